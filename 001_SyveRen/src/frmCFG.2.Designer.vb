@@ -1,0 +1,54 @@
+Partial Class frmCFG
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents panZIP As System.Windows.Forms.Panel
+    Friend WithEvents panCOPY As System.Windows.Forms.Panel
+    Friend WithEvents btZIPDel As System.Windows.Forms.Button
+    Friend WithEvents btZIPAdd As System.Windows.Forms.Button
+    Friend WithEvents ecrFileZip As System.Windows.Forms.TextBox
+    Friend WithEvents listZIP As System.Windows.Forms.ListBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents ecrDestZip As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents chkZIP As System.Windows.Forms.CheckBox
+    Friend WithEvents lblZIP As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents ecrNumDias As System.Windows.Forms.NumericUpDown
+    Friend WithEvents btCPYDel As System.Windows.Forms.Button
+    Friend WithEvents btCPYAdd As System.Windows.Forms.Button
+    Friend WithEvents ecrCopiar As System.Windows.Forms.TextBox
+    Friend WithEvents listCopiar As System.Windows.Forms.ListBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents ecrPastaCPY As System.Windows.Forms.TextBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents chkCopiar As System.Windows.Forms.CheckBox
+    Friend WithEvents lblCopy As System.Windows.Forms.Label
+    Friend WithEvents btCPYChange As System.Windows.Forms.Button
+    Friend WithEvents btZIPChange As System.Windows.Forms.Button
+    Friend WithEvents pTabBase As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents pTabRight As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents pTabLeft As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents ecrRef As System.Windows.Forms.TextBox
+    Friend WithEvents pBDS As PictureBox
+    Friend WithEvents pZIP As PictureBox
+    Friend WithEvents pCopiar As PictureBox
+    Friend WithEvents pSheduler As PictureBox
+    Friend WithEvents pGravar As PictureBox
+    Friend WithEvents ToolTipMenu As ToolTip
+    Friend WithEvents ToolTipCampos As ToolTip
+    Friend WithEvents btPasta As Button
+    Friend WithEvents panFTP As Panel
+    Friend WithEvents btFTPChange As Button
+    Friend WithEvents btFTPdel As Button
+    Friend WithEvents btFTPadd As Button
+    Friend WithEvents ecrFileFTP As TextBox
+    Friend WithEvents ListFTP As ListBox
+    Friend WithEvents lblFtpLista As Label
+    Friend WithEvents ecrFTPDestino As TextBox
+    Friend WithEvents lblFtpDestino As Label
+    Friend WithEvents chkUsarFtp As CheckBox
+    Friend WithEvents lblFTP As Label
+    Friend WithEvents pFTP As PictureBox
+    Friend WithEvents ecrSenhaFTP As TextBox
+    Friend WithEvents chkSenhaFTP As CheckBox
+End Class

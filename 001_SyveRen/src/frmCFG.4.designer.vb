@@ -1,0 +1,53 @@
+Partial Class frmCFG
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ListShed As System.Windows.Forms.ComboBox
+    Friend WithEvents ecrDtHr As System.Windows.Forms.DateTimePicker
+    Friend WithEvents chkDoErro As System.Windows.Forms.CheckBox
+    Friend WithEvents chkDoOK As System.Windows.Forms.CheckBox
+    Friend WithEvents ecrLoginEmail As System.Windows.Forms.TextBox
+    Friend WithEvents ecrSenhaEmail As System.Windows.Forms.TextBox
+    Friend WithEvents ecrDesign As System.Windows.Forms.TextBox
+    Friend WithEvents EcrDestTo As System.Windows.Forms.TextBox
+    Friend WithEvents ecrSMTP As System.Windows.Forms.TextBox
+    Friend WithEvents panDiaMes As Panel
+    Friend WithEvents updnDias As NumericUpDown
+    Friend WithEvents lblEmcada As Label
+    Friend WithEvents lblTipoE As Label
+    Friend WithEvents panSemana As Panel
+    Friend WithEvents dw1 As CheckBox
+    Friend WithEvents dw7 As CheckBox
+    Friend WithEvents dw6 As CheckBox
+    Friend WithEvents dw5 As CheckBox
+    Friend WithEvents dw4 As CheckBox
+    Friend WithEvents dw3 As CheckBox
+    Friend WithEvents dw2 As CheckBox
+    Friend WithEvents pTesteEmail As PictureBox
+    Friend WithEvents Label15 As Label
+    Friend WithEvents panSHE As Panel
+    Friend WithEvents btPastaLimpa As Button
+    Friend WithEvents btLimpaChange As Button
+    Friend WithEvents btLimpaDel As Button
+    Friend WithEvents btLimpaAdd As Button
+    Friend WithEvents ecrDirLimpeza As TextBox
+    Friend WithEvents ListLimpeza As ListBox
+    Friend WithEvents Label22 As Label
+    Friend WithEvents chkLimpeza As CheckBox
+    Friend WithEvents lblLimpeza As Label
+    Friend WithEvents Label10 As Label
+    Friend WithEvents lblStop As Label
+    Friend WithEvents ImgStop As PictureBox
+    Friend WithEvents imgChange As PictureBox
+    Friend WithEvents chkIncPastaZip As CheckBox
+    Friend WithEvents chkEmailRes As CheckBox
+    Friend WithEvents HelpProvider1 As HelpProvider
+    Friend WithEvents ecrListOP As ComboBox
+    Friend WithEvents Label16 As Label
+    Friend WithEvents chkUsarS3 As CheckBox
+    Friend WithEvents pan_FTPAzure As Panel
+    Friend WithEvents pan_S3 As Panel
+    Friend WithEvents Label23 As Label
+    Friend WithEvents ecrSecretKey As TextBox
+    Friend WithEvents ecrAccessKey As TextBox
+    Friend WithEvents chkSecretkey As CheckBox
+End Class

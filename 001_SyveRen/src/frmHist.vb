@@ -1,0 +1,99 @@
+Imports EvmeLia
+Public Class frmHist
+    Dim myTop As Integer
+    Dim myLeft As Integer
+    Dim myWidth As Integer
+    Dim myHeight As Integer
+    Dim eColorBack As Color
+    Dim eColorTextBack As Color
+    Private WithEvents oSettings As Classes.Geral.ClsMultiCfg
+    Sub New(ByRef ObjCfgs As Classes.Geral.ClsMultiCfg, ByVal pTop As Integer, ByVal pLeft As Integer, ByVal pWidth As Integer, ByVal pHeight As Integer, ByVal oBackColor As Color, ByVal oTextColor As Color)
+
+        ' This call is required by the designer.
+        InitializeComponent()
+
+        ' Add any initialization after the InitializeComponent() call.
+        myTop = pTop
+        myLeft = pLeft
+        myWidth = pWidth
+        myHeight = pHeight
+        oSettings = ObjCfgs
+        eColorBack = Color.LightGray
+        eColorTextBack = Color.Black
+    End Sub
+    Private Sub frmCFG_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+
+        HelpProvider1.HelpNamespace = My.Application.Info.DirectoryPath & "\" & Classes.Rotinas.Op.MyHelpFile()
+        Me.Left = myLeft
+        Me.Top = myTop
+        Me.Width = myWidth
+        Me.Height = myHeight
+        Me.WindowState = FormWindowState.Normal
+        Try
+            ' The log is read as Unicode plain text, and the delete button writes it back with the
+            ' same path and encoding. If loading fails, the viewer shows the error message instead
+            ' of the log.
+            verHist.LoadFile(My.Application.Info.DirectoryPath & "\" & "HistSS" & ".txt", RichTextBoxStreamType.UnicodePlainText)
+        Catch ex As Exception
+            verHist.Text = ex.Message
+        End Try
+        With verHist
+            .Focus()
+            ' Ctrl+End goes to the focused control, so Focus must come first. This leaves the
+            ' caret and view at the end of the log.
+            SendKeys.Send("^{END}")
+        End With
+    End Sub
+    Private Sub frmCFG_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
+        ' Colocar no meio
+        Me.btGoDel.Top = Me.btGoUP.Top + Me.btGoUP.Height + (Me.btGoDown.Top - (Me.btGoUP.Top + Me.btGoUP.Height)) \ 2
+        Me.btGoDel.Top = Me.btGoDel.Top - (Me.btGoDel.Height \ 2)
+
+    End Sub
+
+#Region "BotoesSupeiores"
+#Region "Efeitos"
+    Private Sub pTesteEmail_Entrar(sender As Object, e As System.EventArgs) Handles btGoUP.MouseHover, btGoDown.MouseHover, pExit.MouseHover
+        CType(sender, System.Windows.Forms.PictureBox).BorderStyle = BorderStyle.FixedSingle
+    End Sub
+    Private Sub pTesteEmail_Sair(sender As Object, e As System.EventArgs) Handles btGoUP.MouseLeave, btGoDown.MouseLeave, pExit.MouseLeave
+        CType(sender, System.Windows.Forms.PictureBox).BorderStyle = BorderStyle.None
+    End Sub
+#End Region
+
+    Private Sub pExit_Click(sender As Object, e As EventArgs) Handles pExit.Click
+        Me.Close()
+
+    End Sub
+
+    Private Sub btGoUP_Click(sender As Object, e As EventArgs) Handles btGoUP.Click
+        With verHist
+            .Focus()
+            ' Searches backwards from the caret for the previous "GRAVADO EM" and selects it. The
+            ' search ignores case because MatchCase is not set. If nothing is found the selection
+            ' stays where it was.
+            .Find("GRAVADO EM", .SelectionStart, RichTextBoxFinds.Reverse)
+            ' HOME moves the caret to the start of the line holding the match. SendKeys only
+            ' reaches verHist because it has the focus.
+            SendKeys.Send("{HOME}")
+        End With
+
+
+    End Sub
+
+    Private Sub btGoDown_Click(sender As Object, e As EventArgs) Handles btGoDown.Click
+
+        With verHist
+            .Focus()
+            SendKeys.Send("^{END}")
+        End With
+    End Sub
+#End Region
+
+    Private Sub btGoDel_Click(sender As Object, e As EventArgs) Handles btGoDel.Click
+        If Cyraren.Rotinas.Dialogos.MostraMensagem(ParentForm, "Historial", "Confirma a eliminação do historial?", True) Then
+            verHist.Text = ""
+            verHist.SaveFile(My.Application.Info.DirectoryPath & "\" & "HistSS" & ".txt", RichTextBoxStreamType.UnicodePlainText)
+        End If
+    End Sub
+End Class
