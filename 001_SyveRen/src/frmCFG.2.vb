@@ -131,7 +131,7 @@ Partial Public Class frmCFG
     Private Sub frmCFG_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         bLoadON = True
 
-        Me.HelpProvider1.HelpNamespace = My.Application.Info.DirectoryPath & "\" & EvmeLia.Classes.Rotinas.Op.MyHelpFile()
+        Me.HelpProvider1.HelpNamespace = My.Application.Info.DirectoryPath & "\" & EvmeLia.Classes.Rotinas.UtilityFunctions.MyHelpFile()
 
         Me.Left = myLeft : Me.Top = myTop : Me.Width = myWidth : Me.Height = myHeight
         Me.WindowState = FormWindowState.Normal

@@ -99,7 +99,7 @@ Public Class frmExe
 
         Dim j, i As Integer
 
-        HelpProvider1.HelpNamespace = My.Application.Info.DirectoryPath + "\" + Rotinas.Op.MyHelpFile
+        HelpProvider1.HelpNamespace = My.Application.Info.DirectoryPath + "\" + Rotinas.UtilityFunctions.MyHelpFile
 
         Me.Left = myLeft
         Me.Top = myTop
@@ -540,7 +540,7 @@ Public Class frmExe
                 .Maximum = 14
             End With
             BdName = oSettings.CfgLinha(m_IndiceCfg).ListaBDALL(iNextBackup)
-            TxtBk = Rotinas.Op.SubstituirVarBakups(oSettings.CfgLinha(m_IndiceCfg).PrefixoBackup)
+            TxtBk = Rotinas.UtilityFunctions.SubstituirVarBakups(oSettings.CfgLinha(m_IndiceCfg).PrefixoBackup)
 
             ' With CriaSubPasta set, each database gets its own folder under PastaBackup, created
             ' if missing.
@@ -949,7 +949,7 @@ Public Class frmExe
         With oSettings
             For nFileItem As Integer = 1 To .CfgLinha(m_IndiceCfg).NumFilesCopy
 
-                sProcessFile = Rotinas.Op.SubstituirVarBakups(.CfgLinha(m_IndiceCfg).FilesCopy(nFileItem))
+                sProcessFile = Rotinas.UtilityFunctions.SubstituirVarBakups(.CfgLinha(m_IndiceCfg).FilesCopy(nFileItem))
                 ' Each entry is either a folder, in which case its top-level files are taken
                 ' without subfolders, or a single file, or a folder followed by a search pattern.
                 ' Any other path, including one that does not exist, is treated as a pattern.
@@ -1003,10 +1003,10 @@ Public Class frmExe
                 e.Cancel = True
                 Exit For
             Else
-                fSource = Rotinas.Op.SubstituirVarBakups(sListaFiles(iZip))
+                fSource = Rotinas.UtilityFunctions.SubstituirVarBakups(sListaFiles(iZip))
                 Me.Invoke(New DisplayInfoDelegate(AddressOf DisplayBarraLista), " Ficheiro " & iZip + 1 & " de " & iTamanho)
                 Dim sStr() As String = fSource.Split("\")
-                Me.Invoke(New ProcessarBarra((AddressOf IniciarBarra)))
+                Me.Invoke(New ProcessarBarra(AddressOf IniciarBarra))
 
                 ' Only the file name is kept, so every file lands directly in PastaCopy. Files
                 ' with the same name from different sources replace each other, because flags 0
@@ -1127,7 +1127,7 @@ Public Class frmExe
                     Me.Invoke(New DisplayInfoDelegate(AddressOf DisplayItem), sPath & " >" & sFile.Length.ToString & " ficheiro(s) ")
 
 
-                    Me.Invoke(New ReiniciarBarra((AddressOf IniciarBarraItem)), sFile.Length)
+                    Me.Invoke(New ReiniciarBarra(AddressOf IniciarBarraItem), sFile.Length)
 
                     For i As Integer = 0 To sFile.Length() - 1
                         If worker.CancellationPending Then
@@ -1264,7 +1264,7 @@ Public Class frmExe
             .Maximum = 100
         End With
         LastFileZip = ""
-        m_FicheiroZIP = Rotinas.Op.SubstituirVarBakups(oSettings.CfgLinha(m_IndiceCfg).FicheiroZIP)
+        m_FicheiroZIP = Rotinas.UtilityFunctions.SubstituirVarBakups(oSettings.CfgLinha(m_IndiceCfg).FicheiroZIP)
         DisplayResults("Comprimir para > " + m_FicheiroZIP)
         InfoLista.Text = " Obter lista de ficheiros ..."
         Try
@@ -1518,7 +1518,7 @@ Public Class frmExe
 
         With oSettings
             For nFileItem As Integer = 1 To .CfgLinha(m_IndiceCfg).NumFilesCloud
-                sProcessFile = Rotinas.Op.SubstituirVarBakups(.CfgLinha(m_IndiceCfg).FilesCloud(nFileItem))
+                sProcessFile = Rotinas.UtilityFunctions.SubstituirVarBakups(.CfgLinha(m_IndiceCfg).FilesCloud(nFileItem))
 
                 If Directory.Exists(sProcessFile) And Not File.Exists(sProcessFile) Then
                     For Each foundFile As String In Directory.GetFiles(sProcessFile)

@@ -23,7 +23,7 @@ Public Class frmHist
     End Sub
     Private Sub frmCFG_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
-        HelpProvider1.HelpNamespace = My.Application.Info.DirectoryPath & "\" & Classes.Rotinas.Op.MyHelpFile()
+        HelpProvider1.HelpNamespace = My.Application.Info.DirectoryPath & "\" & Classes.Rotinas.UtilityFunctions.MyHelpFile()
         Me.Left = myLeft
         Me.Top = myTop
         Me.Width = myWidth

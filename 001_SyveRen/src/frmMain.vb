@@ -46,7 +46,7 @@ Public Class frmMain
         ObjLicenca = New clsReadLicenca()
         m_Hasp = New ClsHaspDisc()
         ' Add any initialization after the InitializeComponent() call.
-        HelpProvider1.HelpNamespace = My.Application.Info.DirectoryPath & "\" & Op.MyHelpFile()
+        HelpProvider1.HelpNamespace = My.Application.Info.DirectoryPath & "\" & UtilityFunctions.MyHelpFile()
         lblTitulo.Text = My.Application.Info.Title & " v" & My.Application.Info.Version.Major.ToString & "." & My.Application.Info.Version.Minor.ToString("0") & "." & My.Application.Info.Version.Build.ToString("0")
         ' Refresh drops any state cached before the name was set.
         With ServiceSS

@@ -52,7 +52,7 @@ Public Class frmMSG
 
     Private Sub frmMsg_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Me.HelpProvider1.HelpNamespace = My.Application.Info.DirectoryPath & "\" & Rotinas.Op.MyHelpFile()
+        Me.HelpProvider1.HelpNamespace = My.Application.Info.DirectoryPath & "\" & Rotinas.UtilityFunctions.MyHelpFile()
         bMoveForm = False
 
         btYes.Visible = busoYesNo

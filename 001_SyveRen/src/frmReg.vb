@@ -34,14 +34,14 @@ Public Class frmReg
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
 
-        Me.HelpProvider1.HelpNamespace = My.Application.Info.DirectoryPath & "\" & Classes.Rotinas.Op.MyHelpFile
+        Me.HelpProvider1.HelpNamespace = My.Application.Info.DirectoryPath & "\" & Classes.Rotinas.UtilityFunctions.MyHelpFile
 
         m_lic = oLicenca
         ' A valid licence pre-fills the entity details and selects "Renovação de 1 ano" (index 2).
         ' Otherwise placeholder text and "Subscrição de 1 ano" (index 0) are shown. The indexes
         ' depend on the item order set in InitializeComponent.
         If m_lic.Valida Then
-            ecrNIF.Text = m_lic.NIF
+            ecrNIF.Text = m_lic.TaxId
             ecrNome.Text = m_lic.Empresa
             ecrNotas.Text = ""
             ecrTipo.SelectedIndex = 2
@@ -175,7 +175,7 @@ Public Class frmReg
             .SMTP_Envio = "mail.fornecedor.example"
             .SMTP_NameUser = "Fornecedor Registo"
             .SMTP_User = "noreply@fornecedor.example"
-            .SMTP_Senha = Classes.Rotinas.Op.DescodificarSenha("[SS]ENCODED_SMTP_PASSWORD_PLACEHOLDER")
+            .SMTP_Senha = Classes.Rotinas.UtilityFunctions.DescodificarSenha("[SS]ENCODED_SMTP_PASSWORD_PLACEHOLDER")
             .MsgIsHTML = True
 
             ' On failure the error text from Mensagem is shown instead of the success message.

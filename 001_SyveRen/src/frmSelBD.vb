@@ -14,7 +14,7 @@ Public Class frmSelBD
 
         bOk = False
 
-        HelpProvider1.HelpNamespace = My.Application.Info.DirectoryPath & "\" & Rotinas.Op.MyHelpFile
+        HelpProvider1.HelpNamespace = My.Application.Info.DirectoryPath & "\" & Rotinas.UtilityFunctions.MyHelpFile
 
 
         lblTitulo.Text = "  Seleccionar base de dados..."

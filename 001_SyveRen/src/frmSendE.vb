@@ -17,7 +17,7 @@ Public Class frmSendE
     ''' </summary>
     Public Sub New(ByVal sSmtp As String, ByVal sLogin As String, ByVal sSenha As String, ByVal sNome As String)
         Call Me.InitializeComponent
-        Me.HelpProvider1.HelpNamespace = My.Application.Info.DirectoryPath + "\" + Rotinas.Op.MyHelpFile()
+        Me.HelpProvider1.HelpNamespace = My.Application.Info.DirectoryPath + "\" + Rotinas.UtilityFunctions.MyHelpFile()
         m_senha = sSenha
         m_Nome = sNome
         ecrSMTP.Text = sSmtp

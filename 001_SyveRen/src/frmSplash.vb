@@ -29,7 +29,7 @@ Public Class frmSplash
 
         ' The help file is looked up beside the executable, replacing the path set in the
         ' designer.
-        HelpProvider1.HelpNamespace = My.Application.Info.DirectoryPath + "\" + EvmeLia.Classes.Rotinas.Op.MyHelpFile()
+        HelpProvider1.HelpNamespace = My.Application.Info.DirectoryPath + "\" + EvmeLia.Classes.Rotinas.UtilityFunctions.MyHelpFile()
 
         InfoProtecao()
         ' A version of 2.3.5 shows as "v2.3.05". The build number is padded to two digits and the

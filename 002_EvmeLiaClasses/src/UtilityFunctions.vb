@@ -1,3 +1,4 @@
+Namespace Rotinas
 Public Class UtilityFunctions
 
     Public Shared Function MyHelpFile() As String
@@ -657,3 +658,4 @@ Public Class UtilityFunctions
 
 
 End Class
+End Namespace

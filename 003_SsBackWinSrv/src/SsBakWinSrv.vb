@@ -1,7 +1,7 @@
 Imports System.ServiceProcess
 Imports EvmeLia.Classes.Operacoes
 Imports EvmeLia.Classes.Geral
-Imports EvmeLia.Classes.Rotinas.Op
+Imports EvmeLia.Classes.Rotinas.UtilityFunctions
 Imports System.IO
 Imports System.Text
 Imports System.Configuration.Install

@@ -345,7 +345,7 @@ Public Class cls0000Criptar
         For i = 1 To size
             carac = Asc(Mid(mvarTexto, i, 1))
             key = key + 1
-            Mid$(temp2, key, 1) = Chr$((carac And 63) + 59)
+            Mid$(temp2, key, 1) = Chr((carac And 63) + 59)
             Select Case (i Mod 3)
                 Case 1
                     asciiHigh2bit = asciiHigh2bit Or ((carac \ 64) * 16)
@@ -362,7 +362,7 @@ Public Class cls0000Criptar
         Next
         If (size Mod 3) <> 0 Then
             key = key + 1
-            Mid(temp2, key, 1) = Chr$(asciiHigh2bit + 59)
+            Mid(temp2, key, 1) = Chr(asciiHigh2bit + 59)
         End If
         'ajuste de caracteres
         mvarTexto = temp2
@@ -420,7 +420,7 @@ Public Class cls0000Criptar
                     ascii2 = (ascii1 And 3) * 64
                     posTexto = posTexto + 1
             End Select
-            Mid$(temp2, ii, 1) = Chr$(asciiByte Or ascii2)
+            Mid$(temp2, ii, 1) = Chr(asciiByte Or ascii2)
         Next
         mvarTexto = temp2
         Exit Sub

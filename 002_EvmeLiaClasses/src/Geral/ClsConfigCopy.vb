@@ -654,6 +654,16 @@ Public Class ClsConfigCopy
         End Set
     End Property
 
+    ''' <summary>
+    ''' The values of CloudTipo, as TemFTP, TemAZURE and TemRepS3 read them.
+    ''' </summary>
+    Public Enum enumCloud
+        None = 0
+        Ftp = 1
+        Azure = 2
+        s3 = 3
+    End Enum
+
     Public Property CloudTipo() As Integer
         Get
             CloudTipo = mvarCloudTipo

@@ -264,7 +264,7 @@ Namespace Geral
             Dim iCampo As Short
             Dim sNomeFich As String
             Dim sChave As String
-            Dim cript As New Base.cls2004Criptar
+            Dim cript As New Base.Cls2001Criptar
             Dim sChaveNlinhas As String
             Dim sTexto As String
             Dim cmprimento As Short

@@ -233,7 +233,7 @@ Namespace Operacoes
                     ' the loop goes on with the next file.
                     If System.IO.File.Exists(fileName_) Then
                         RaiseEvent OnSendFileBegin(filePath)
-                        Await srcFile.UploadFromFileAsync(fileName_, FileMode.OpenOrCreate, m_cts.Token)
+                        Await srcFile.UploadFromFileAsync(fileName_, m_cts.Token)
                         RaiseEvent OnSendFileEnd(filePath)
                     Else
                         RaiseEvent OnSendFileError(filePath)

@@ -109,21 +109,21 @@ Public Class ClsSendRepositorioS3Copia
             ' into a parent folder and a pattern, for example "C:\Bak\*.bak" becomes
             ' GetFiles("C:\Bak", "*.bak"). If that parent folder does not exist, the exception
             ' propagates out of DoSendFilesS3.
-            If IO.Directory.Exists(auxPath) And IO.File.Exists(auxPath) = False Then
-                Dim files As String() = IO.Directory.GetFiles(auxPath)
+            If System.IO.Directory.Exists(auxPath) And System.IO.File.Exists(auxPath) = False Then
+                Dim files As String() = System.IO.Directory.GetFiles(auxPath)
                 For Each f In files
                     ReDim Preserve m_listaFiles(m_counter)
                     m_listaFiles(m_counter) = f
                     m_counter += 1
                 Next
-            ElseIf IO.Directory.Exists(auxPath) = False And IO.File.Exists(auxPath) Then
+            ElseIf System.IO.Directory.Exists(auxPath) = False And System.IO.File.Exists(auxPath) Then
                 ReDim Preserve m_listaFiles(m_counter)
                 m_listaFiles(m_counter) = auxPath
                 m_counter += 1
             Else
                 Dim elements As String() = auxPath.Split("\"c)
                 Dim fileName As String = elements(elements.Length - 1)
-                Dim files As String() = IO.Directory.GetFiles(auxPath.Substring(0, auxPath.Length - (fileName.Length + 1)), fileName)
+                Dim files As String() = System.IO.Directory.GetFiles(auxPath.Substring(0, auxPath.Length - (fileName.Length + 1)), fileName)
                 For Each f In files
                     ReDim Preserve m_listaFiles(m_counter)
                     m_listaFiles(m_counter) = f
