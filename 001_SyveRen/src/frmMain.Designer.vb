@@ -216,7 +216,6 @@ Partial Class frmMain
         'ToolTip1
         '
         Me.ToolTip1.AutoPopDelay = 5000
-        Me.ToolTip1.BackColor = System.Drawing.Color.Transparent
         Me.ToolTip1.InitialDelay = 10
         Me.ToolTip1.ReshowDelay = 100
         '

@@ -1094,7 +1094,7 @@ Public Class ClsConfigCopy
             dDataSEM = Replace(dDataSEM, ".", "")
             dDataSEM = Replace(dDataSEM, ":", "")
 
-            dDataSEH = CStr(Format(TimeOfDay, "HHnn"))
+            dDataSEH = CStr(Format(TimeOfDay, "HHmm"))
             dDataSEH = Replace(dDataSEH, "/", "")
             dDataSEH = Replace(dDataSEH, "-", "")
             dDataSEH = Replace(dDataSEH, ".", "")

@@ -1,0 +1,130 @@
+Imports EvmeLia.Classes.Geral
+Imports EvmeLia.Classes.Rotinas
+
+Public Class ConfigTests
+
+    Private Shared Function NovaPasta() As String
+        Dim s As String = Path.Combine(Path.GetTempPath(), "syveren-" & Guid.NewGuid().ToString("N")) & "/"
+        Directory.CreateDirectory(s)
+        Return s
+    End Function
+
+    <Fact>
+    Public Sub GravarELerConfiguracao_GuardaSenhasCodificadas()
+        Dim sPasta As String = NovaPasta()
+        Dim sFile As String = sPasta & "Copy.txt"
+        ' As the configuration screen gets it: loaded through ClsMultiCfg (no Copy.txt yet).
+        Dim m As New ClsMultiCfg("1234")
+        m.CarregarConfiguracao(False, False, sPasta)
+        Dim c As ClsConfigCopy = m.CfgLinha(1)
+        With c
+            .Titulo = "Diario"
+            .Server = "127.0.0.1,1433"
+            .User = "sa"
+            .Senha = "SenhaBD1"
+            .AddBD("Vendas*")
+            .PrefixoBackup = "![D]_"
+            .PastaBackup = "/tmp/bk"
+            .AddFileZIP("/tmp/a.txt")
+            .FicheiroZIP = "/tmp/z.zip"
+            .SenhaZIP = "SenhaZip2"
+            .AddFileCopy("/tmp/src")
+            .PastaCopy = "/tmp/dst"
+            .CpyDiferencial = True
+            .CloudTipo = ClsConfigCopy.enumCloud.Ftp
+            .AddFileFTP("/tmp/z.zip")
+            .CloudDestino = "ftp://127.0.0.1:2121/up"
+            .CloudUser = "u"
+            .CloudSenha = "SenhaFtp3"
+            .EmailUse = True
+            .EmailSMTP = "127.0.0.1"
+            .EmailSenha = "SenhaMail4"
+            .EmailPort = 2525
+        End With
+        Assert.True(c.GravarConfiguracao(sFile), c.Mensagem)
+
+        Dim sTexto As String = File.ReadAllText(sFile)
+        For Each sLinha In {"PS=[SS]", "SZ=[SS]", "OU=[SS]", "3W=[SS]"}
+            Assert.Contains(sLinha, sTexto)
+        Next
+        Assert.DoesNotContain("Senha", sTexto)
+
+        Dim r As New ClsConfigCopy("1234")
+        Assert.True(r.LoadConfiguracao(False, False, sFile), r.Mensagem)
+        Assert.Equal("Diario", r.Titulo)
+        Assert.Equal("SenhaBD1", r.Senha)
+        Assert.Equal("SenhaZip2", r.SenhaZIP)
+        Assert.Equal("SenhaFtp3", r.CloudSenha)
+        Assert.Equal("SenhaMail4", r.EmailSenha)
+        Assert.Equal("Vendas*", r.ListaBD(1))
+        Assert.Equal("![D]_", r.PrefixoBackup)
+        Assert.Equal("/tmp/src", r.FilesCopy(1))
+        Assert.True(r.CpyDiferencial)
+        Assert.True(r.TemFTP)
+        Assert.Equal("ftp://127.0.0.1:2121/up", r.CloudDestino)
+        Assert.Equal(2525, r.EmailPort)
+    End Sub
+
+    <Fact>
+    Public Sub MultiCfg_CadaLinhaDoCfgTemOSeuCopy()
+        Dim sPasta As String = NovaPasta()
+        File.WriteAllText(sPasta & "Copy.txt", "TT=Primeira")
+        Dim m As New ClsMultiCfg("1234")
+        Assert.True(m.CarregarConfiguracao(False, False, sPasta))
+        Assert.Equal(1, m.RowCount)
+
+        Assert.True(m.AddConfiguracao(0))
+        Assert.True(m.AddConfiguracao(0))
+        m.CfgLinha(2).Titulo = "Segunda"
+        m.CfgLinha(3).Titulo = "Terceira"
+        Assert.True(m.GuardarConfiguracao(), m.Mensagem)
+        Assert.Equal({"Primeira", "Segunda", "Terceira"}, File.ReadAllLines(sPasta & "Cfg.txt"))
+        Assert.True(File.Exists(sPasta & "Copy1.txt"))
+        Assert.True(File.Exists(sPasta & "Copy2.txt"))
+
+        Dim n As New ClsMultiCfg("1234")
+        Assert.True(n.CarregarConfiguracao(False, False, sPasta))
+        Assert.Equal(3, n.RowCount)
+        Assert.Equal("Terceira", n.CfgLinha(3).Titulo)
+
+        Assert.True(n.DelConfiguracao(2))
+        Assert.Equal("Terceira", n.CfgLinha(2).Titulo)
+        Assert.False(n.DelConfiguracao(3))
+    End Sub
+
+    <Fact>
+    Public Sub UtilityFunctions_Ajudantes()
+        ' dates and times
+        Assert.Equal(510, UtilityFunctions.CvHoraMinutos("08:30"))
+        Assert.Equal("'2026-03-04'", UtilityFunctions.CVDataTextoSQL(New Date(2026, 3, 4)))
+        Assert.Equal("04-03-2026", UtilityFunctions.InverteData("2026-03-04"))
+        Assert.Equal("2026-03-04", UtilityFunctions.InverteData("04-03-2026"))
+        Assert.Equal(Today, UtilityFunctions.MyDateNow())
+        Dim sTokens As String = UtilityFunctions.SubstituirVarBakups("![D]_![M]_![T]_![S]")
+        Dim agora As Date = Now
+        Assert.Equal(agora.ToString("yyyyMMdd") & "_" & agora.ToString("yyyyMM") & "_" & agora.ToString("HHmm") & "_" & (CInt(agora.DayOfWeek) + 1).ToString, sTokens)
+        ' SQL text
+        Assert.Equal("'O´Neil'", UtilityFunctions.CVTextoSQL("O'Neil"))
+        Assert.Equal("'O´N'", UtilityFunctions.CVTextoLeftSQL("O'Neil", 3))
+        Assert.Equal("1.5", UtilityFunctions.ConverteNumeroSQL("1,5"))
+        ' VAT, rounded half up
+        Assert.Equal(23D, UtilityFunctions.CalculoIva(False, 100D, 0.23D, 2))
+        Assert.Equal(0D, UtilityFunctions.CalculoIva(True, 100D, 0.23D, 2))
+        Assert.Equal(18.7D, UtilityFunctions.CalculoIvaInc(False, 100D, 0.23, 2))
+        ' NIF and postal code
+        Assert.True(UtilityFunctions.ValContribuintePT("123 456 789"))
+        Assert.False(UtilityFunctions.ValContribuintePT("123456780"))
+        Assert.False(UtilityFunctions.ValContribuintePT("345678901"))
+        Assert.True(UtilityFunctions.ValidarNContribuinte("ES", "X1"))
+        Dim sMsg As String = ""
+        Assert.True(UtilityFunctions.ValidarCPostalPT("1000-001 Lisboa", sMsg))
+        Assert.False(UtilityFunctions.ValidarCPostalPT("1000001 Lisboa", sMsg))
+        Assert.Contains("Estrutura", sMsg)
+        ' connection-string keys
+        Dim sValor As String = ""
+        Assert.True(UtilityFunctions.GetKeyConnection("User ID", "Data Source=x;User ID=sa;Password=p", sValor))
+        Assert.Equal("sa", sValor)
+        Assert.False(UtilityFunctions.GetKeyConnection("Timeout", "Data Source=x", sValor))
+    End Sub
+
+End Class
