@@ -694,8 +694,10 @@ Partial Public Class frmCFG
     Private Sub ecrTitulo_LostFocus(sender As Object, e As EventArgs) Handles ecrTitulo.LostFocus
         With EcrListaCfg
             Dim iIndex As Integer = .SelectedIndex
+            bLoadON = True
             .Items.RemoveAt(iIndex)
             .Items.Insert(iIndex, ecrTitulo.Text)
+            bLoadON = False
             .SelectedIndex = iIndex
             .Text = ecrTitulo.Text
         End With

@@ -607,7 +607,7 @@ Partial Class frmCFG
         '
         Me.pTabRight.ColumnCount = 1
         Me.pTabRight.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.pTabRight.Controls.Add(Me.ptUp, 1, 0)
+        Me.pTabRight.Controls.Add(Me.ptUp, 0, 0)
         Me.pTabRight.Controls.Add(Me.Panel2, 0, 1)
         Me.pTabRight.Dock = System.Windows.Forms.DockStyle.Fill
         Me.HelpProvider1.SetHelpKeyword(Me.pTabRight, "1005")
@@ -744,7 +744,7 @@ Partial Class frmCFG
         '
         'panBDS
         '
-        Me.panBDS.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.panBDS.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.panBDS.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.panBDS.Controls.Add(Me.chkDiff)
         Me.panBDS.Controls.Add(Me.ecrListOP)
