@@ -35,7 +35,44 @@ Module Ajuda
         Return True
     End Function
 
+    Function NovaPasta() As String
+        Dim s As String = Path.Combine(Path.GetTempPath(), "syveren-" & Guid.NewGuid().ToString("N")) & "/"
+        Directory.CreateDirectory(s)
+        Return s
+    End Function
+
+    Function TextoDe(c As Windows.Forms.Control) As String
+        ' Mono's MessageBox draws its text: it is kept in the form's field msgbox_text.
+        If c.GetType().Name = "MessageBoxForm" Then Return CStr(Campo(c, "msgbox_text"))
+        Return c.Text & " " & String.Join(" ", c.Controls.Cast(Of Windows.Forms.Control).Select(Function(k) TextoDe(k)))
+    End Function
+
     Function PastaProgramas() As String
         Return AppDomain.CurrentDomain.BaseDirectory
     End Function
 End Module
+
+''' <summary>
+''' Answers every modal dialog that opens on this thread (frmMSG, MessageBox) and keeps its text.
+''' </summary>
+Class RespostaDialogos
+    Implements IDisposable
+    Public ReadOnly Textos As New List(Of String)
+    Private ReadOnly m_Timer As New Windows.Forms.Timer With {.Interval = 100}
+
+    Sub New(resposta As Windows.Forms.DialogResult)
+        AddHandler m_Timer.Tick, Sub()
+                                     For Each f In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList()
+                                         If f.Modal AndAlso f.Visible Then
+                                             Textos.Add(TextoDe(f))
+                                             f.DialogResult = resposta
+                                         End If
+                                     Next
+                                 End Sub
+        m_Timer.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_Timer.Dispose()
+    End Sub
+End Class

@@ -3,12 +3,6 @@ Imports EvmeLia.Classes.Rotinas
 
 Public Class ConfigTests
 
-    Private Shared Function NovaPasta() As String
-        Dim s As String = Path.Combine(Path.GetTempPath(), "syveren-" & Guid.NewGuid().ToString("N")) & "/"
-        Directory.CreateDirectory(s)
-        Return s
-    End Function
-
     <Fact>
     Public Sub GravarELerConfiguracao_GuardaSenhasCodificadas()
         Dim sPasta As String = NovaPasta()
@@ -63,6 +57,33 @@ Public Class ConfigTests
         Assert.True(r.TemFTP)
         Assert.Equal("ftp://127.0.0.1:2121/up", r.CloudDestino)
         Assert.Equal(2525, r.EmailPort)
+    End Sub
+
+    <Fact>
+    Public Sub LoadConfiguracao_RegrasDeFreewareECodigos()
+        Dim sFile As String = NovaPasta() & "Copy.txt"
+        File.WriteAllLines(sFile, {"TT=T", "BS=Vendas*", "BS=Compras", "BS=Stock", "FZ=/a", "FZ=/b", "CC=/c", "CC=/d",
+                                   "PE=/e", "PE=/f", "1E=1", "1W=smtp", "ZU=1", "JU=ftp://x", "QQ=desconhecido"})
+        Dim c As New ClsConfigCopy("1")
+        Assert.True(c.LoadConfiguracao(True, False, sFile))
+        Assert.Equal(1, c.NumBds)
+        Assert.Equal("Compras", c.ListaBD(1))
+        Assert.Equal(1, c.NumFilesZip)
+        Assert.Equal(1, c.NumFilesCopy)
+        Assert.Equal(1, c.NumDirLimpar)
+        Assert.False(c.EmailUse)
+        Assert.Equal("", c.CloudDestino)
+
+        Assert.True(c.LoadConfiguracao(False, False, sFile))
+        Assert.Equal(3, c.NumBds)
+        Assert.Equal(2, c.NumFilesCopy)
+        Assert.True(c.EmailUse)
+        Assert.Equal("ftp://x", c.CloudDestino)
+
+        File.WriteAllLines(sFile, {"TT=T", "XS=sim", "SS=depois"})
+        Assert.False(c.LoadConfiguracao(False, False, sFile))
+        Assert.True(c.Erro)
+        Assert.Equal("", c.Server)
     End Sub
 
     <Fact>
