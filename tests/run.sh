@@ -4,6 +4,8 @@
 set -u
 cd "$(dirname "$0")/.."
 dotnet build tests/SyveRen.Tests -nologo -v q || { echo "0 passed, 1 failed"; exit 1; }
+# frmReg sends to the maker's mail server by name: the tests answer it on this machine.
+grep -q "mail.fornecedor.example" /etc/hosts || echo "127.0.0.1 mail.fornecedor.example" >> /etc/hosts
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 export MONO_IOMAP=all MONO_EVENTLOG_TYPE="local:$PWD/build/eventlog"
 run=(mono "$runner" build/SyveRen.Tests.dll -noshadow -parallel none)

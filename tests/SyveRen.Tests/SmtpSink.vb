@@ -39,9 +39,9 @@ Public Class SmtpSink
                             Do
                                 sLinha = r.ReadLine()
                                 If sLinha Is Nothing OrElse sLinha = "." Then Exit Do
-                                sb.AppendLine(sLinha)
+                                sb.Append(sLinha & vbLf)
                             Loop
-                            Mensagens.Enqueue(sb.ToString())
+                            Mensagens.Enqueue(Descodificar(sb.ToString()))
                             w.WriteLine("250 ok")
                         ElseIf sCmd.StartsWith("QUIT") Then
                             w.WriteLine("221 bye")
@@ -55,6 +55,15 @@ Public Class SmtpSink
         Catch ex As Exception
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Headers as sent, with a base64 body decoded.
+    ''' </summary>
+    Private Shared Function Descodificar(sMsg As String) As String
+        Dim i As Integer = sMsg.IndexOf(vbLf & vbLf)
+        If i < 0 OrElse Not sMsg.Substring(0, i).Contains("Content-Transfer-Encoding: base64") Then Return sMsg
+        Return sMsg.Substring(0, i + 2) & Text.Encoding.UTF8.GetString(Convert.FromBase64String(sMsg.Substring(i + 2)))
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         m_Listener.Stop()
