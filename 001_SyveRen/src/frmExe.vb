@@ -300,9 +300,9 @@ Public Class frmExe
     End Sub
 
     Private Function GetConnectionString() As String
-        ' The stored connection string is extended for asynchronous use because ExecAsyncBackup
-        ' runs BACKUP through BeginExecuteReader and EndExecuteReader.
-        Return oSettings.CfgLinha(m_IndiceCfg).GetConnectionString() + ";Asynchronous Processing=true"
+        ' ExecAsyncBackup runs BACKUP through BeginExecuteReader and EndExecuteReader, which this
+        ' SqlClient allows without the "Asynchronous Processing" keyword (it refuses that keyword).
+        Return oSettings.CfgLinha(m_IndiceCfg).GetConnectionString()
     End Function
 
     Private Delegate Sub DisplayInfoDelegate(ByVal Text As String)
