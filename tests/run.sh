@@ -7,6 +7,8 @@ dotnet build tests/SyveRen.Tests -nologo -v q || { echo "0 passed, 1 failed"; ex
 # frmReg sends to the maker's mail server by name: the tests answer it on this machine.
 grep -q "mail.fornecedor.example" /etc/hosts || echo "127.0.0.1 mail.fornecedor.example" >> /etc/hosts
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
+# moto_server (S3) lives in the machine's Python.
+[ -d "$HOME/.pyenv/shims" ] && export PATH="$PATH:$HOME/.pyenv/shims"
 export MONO_IOMAP=all MONO_EVENTLOG_TYPE="local:$PWD/build/eventlog"
 run=(mono "$runner" build/SyveRen.Tests.dll -noshadow -parallel none)
 [ -n "${DISPLAY:-}" ] || run=(xvfb-run -a -s "-screen 0 1280x1024x24" "${run[@]}")

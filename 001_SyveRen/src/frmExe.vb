@@ -1005,7 +1005,7 @@ Public Class frmExe
             Else
                 fSource = Rotinas.UtilityFunctions.SubstituirVarBakups(sListaFiles(iZip))
                 Me.Invoke(New DisplayInfoDelegate(AddressOf DisplayBarraLista), " Ficheiro " & iZip + 1 & " de " & iTamanho)
-                Dim sStr() As String = fSource.Split("\")
+                Dim sStr() As String = fSource.Split("\"c, "/"c)
                 Me.Invoke(New ProcessarBarra(AddressOf IniciarBarra))
 
                 ' Only the file name is kept, so every file lands directly in PastaCopy. Files
@@ -1576,7 +1576,7 @@ Public Class frmExe
             InfoItem.Text = " " & sfile
             DisplayResultsDetalhes(" " & sfile)
 
-            Dim ss() As String = sfile.Split("\")
+            Dim ss() As String = sfile.Split("\"c, "/"c)
             Dim sdestFile = ss(ss.Length - 1).ToString()
 
             ' The target is CloudDestino plus a slash plus the file name. CloudDestino must

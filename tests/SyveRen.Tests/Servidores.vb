@@ -10,6 +10,39 @@ Module Servidores
     Public Const SqlLogin As String = "sa"
     Public Const SqlSenha As String = "Senha123"
     Private ReadOnly m_Sql As New Lazy(Of Integer)(AddressOf ArrancarSql)
+    Public Const FtpLogin As String = "cliente"
+    Public Const FtpSenha As String = "ftp123"
+    Private ReadOnly m_Ftp As New Lazy(Of String())(Function() Arrancar("/usr/bin/python3", "-m pyftpdlib -i 127.0.0.1 -p {0} -u " & FtpLogin & " -P " & FtpSenha & " -w -d {1}"))
+    Private ReadOnly m_Azure As New Lazy(Of String())(Function() Arrancar("mono", Path.Combine(PastaProgramas(), "AzureFiles.exe") & " {0} {1}"))
+    ' moto_server runs under libfaketime, whose offset the file RelogioS3 names sets, so that a
+    ' test can store an object dated in the past.
+    Public ReadOnly RelogioS3 As String = Path.GetTempFileName()
+    Private ReadOnly m_S3 As New Lazy(Of String())(Function() Arrancar("moto_server", "-H 127.0.0.1 -p {0}",
+        New Dictionary(Of String, String) From {{"LD_PRELOAD", "/usr/lib/x86_64-linux-gnu/faketime/libfaketimeMT.so.1"},
+                                                {"FAKETIME_TIMESTAMP_FILE", RelogioS3}, {"FAKETIME_NO_CACHE", "1"}}))
+
+    ''' <summary>The FTP server (pyftpdlib): its address and the folder it writes to.</summary>
+    Function ServidorFtp() As String()
+        Return m_Ftp.Value
+    End Function
+
+    ''' <summary>The Azure File stand-in (stubs/AzureFiles): its address and its folder.</summary>
+    Function ServidorAzure() As String()
+        Return m_Azure.Value
+    End Function
+
+    ''' <summary>moto_server, for S3: its address.</summary>
+    Function ServidorS3() As String
+        Return m_S3.Value(0)
+    End Function
+
+    Private Function Arrancar(sPrograma As String, sArgs As String, Optional ambiente As Dictionary(Of String, String) = Nothing) As String()
+        Dim nPorta As Integer = PortaLivre()
+        Dim sPasta As String = NovaPasta()
+        File.WriteAllText(RelogioS3, "+0")
+        Iniciar(sPrograma, String.Format(sArgs, nPorta, sPasta), nPorta, ambiente)
+        Return {"127.0.0.1:" & nPorta, sPasta}
+    End Function
 
     Function PortaLivre() As Integer
         Dim l As New TcpListener(IPAddress.Loopback, 0)
@@ -36,8 +69,16 @@ Module Servidores
     End Function
 
     ''' <summary>Starts a server program, ends it when the run ends, and waits for its port.</summary>
-    Sub Iniciar(sPrograma As String, sArgs As String, nPorta As Integer)
-        Dim p As Process = Process.Start(New ProcessStartInfo(sPrograma, sArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+    Sub Iniciar(sPrograma As String, sArgs As String, nPorta As Integer, Optional ambiente As Dictionary(Of String, String) = Nothing)
+        Dim psi As New ProcessStartInfo(sPrograma, sArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+        If ambiente IsNot Nothing Then
+            For Each v In ambiente
+                psi.EnvironmentVariables(v.Key) = v.Value
+            Next
+        End If
+        Dim p As Process = Process.Start(psi)
+        p.BeginOutputReadLine()
+        p.BeginErrorReadLine()
         AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() If Not p.HasExited Then p.Kill()
         AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not p.HasExited Then p.Kill()
         Assert.True(EsperarAte(Function()

@@ -222,7 +222,7 @@ Namespace Operacoes
                 For nIndex = 0 To m_ListaFiles.Length - 1
                     filePath = m_ListaFiles(nIndex)
                     If m_bInfoReduzida = False Then m_Mensagem = m_Mensagem & vbNewLine & "   " & filePath
-                    sFiles = filePath.Split("\"c)
+                    sFiles = filePath.Split("\"c, "/"c)
                     ' Only the file name is kept. Files with the same name from different source
                     ' folders map to the same file on the share.
                     sNameFile = sFiles(sFiles.Length - 1)

@@ -79,7 +79,7 @@ Public Class ClsUseFTP
             Using client As New WebClient
                 client.Credentials = New NetworkCredential(oSettings.CloudUser, oSettings.CloudSenha)
                 For i = 0 To m_Counter - 1
-                    Dim ss() As String = m_ListaFiles(i).Split("\")
+                    Dim ss() As String = m_ListaFiles(i).Split("\"c, "/"c)
                     client.UploadFile(New Uri(oSettings.CloudDestino & "/" & ss(ss.Length - 1)), m_ListaFiles(i))
                     If m_bInfoReduzida = False Then
                         m_Mensagem = m_Mensagem & vbCrLf & "   " & m_ListaFiles(i)

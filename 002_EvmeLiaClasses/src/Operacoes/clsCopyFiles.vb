@@ -107,7 +107,7 @@ Public Class clsCopyFiles
 
         For i = 0 To m_Counter - 1
             sFicheiro = Classes.Rotinas.UtilityFunctions.SubstituirVarBakups(m_ListaFiles(i))
-            Array = sFicheiro.Split("\")
+            Array = sFicheiro.Split("\"c, "/"c)
             ' Only the file name is kept, so sources with the same name from different folders go
             ' to one destination and the later one overwrites the earlier.
             sFicheiroDestino = sPastaParaCopiar & Array(Array.Length - 1)

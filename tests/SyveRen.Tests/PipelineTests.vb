@@ -1,0 +1,194 @@
+Imports EvmeLia.Classes.Geral
+Imports EvmeLia.Classes.Operacoes
+
+Public Class PipelineTests
+
+    ''' <summary>Runs ClsProcesso as the service does and waits for its closing OnStop.</summary>
+    Private Shared Function Correr(c As ClsConfigCopy, Optional passos As List(Of String) = Nothing) As String
+        Dim p As New ClsProcesso(c)
+        Dim fim As New Threading.ManualResetEvent(False)
+        AddHandler p.OnStop, Sub(bErro, bForcado, sMsg) If Not bForcado Then fim.Set()
+        AddHandler p.OnExecuta, Sub(n, m, bErro, bGrave) If passos IsNot Nothing Then passos.Add(n & If(bErro, " ERRO ", " ") & m)
+        p.Executa()
+        Assert.True(fim.WaitOne(60000), "o processo não terminou")
+        Return p.Mensagem
+    End Function
+
+    Private Shared Function Copias(sPasta As String) As ClsConfigCopy
+        Dim c As New ClsConfigCopy("1")
+        c.Titulo = "Copias"
+        Directory.CreateDirectory(sPasta & "origem")
+        File.WriteAllText(sPasta & "origem/a.txt", "aaa")
+        File.WriteAllText(sPasta & "origem/b.txt", "bbb")
+        c.AddFileCopy(sPasta & "origem")
+        c.PastaCopy = sPasta & "destino"
+        Directory.CreateDirectory(c.PastaCopy)
+        c.AddFileFTP(sPasta & "origem")
+        c.CloudTipo = ClsConfigCopy.enumCloud.None
+        Return c
+    End Function
+
+    <Fact>
+    Public Sub Processo_TodosOsPassosLocaisEEmail()
+        Dim sPasta As String = NovaPasta()
+        Dim c = Copias(sPasta)
+        c.Server = ServidorSql() : c.User = SqlLogin : c.Senha = SqlSenha
+        c.AddBD("Compras")
+        c.PastaBackup = sPasta & "bk"
+        Directory.CreateDirectory(c.PastaBackup)
+        c.AddFileZIP(sPasta & "origem/a.txt")
+        c.AddFileZIP(sPasta & "origem/b.txt")
+        c.FicheiroZIP = sPasta & "z_![D].zip"
+        c.SenhaZIP = "zipsenha"
+        c.IncPastaZip = False
+        c.CpyDiferencial = True
+        Directory.CreateDirectory(sPasta & "lixo")
+        File.WriteAllText(sPasta & "lixo/velho.tmp", "x")
+        c.AddDirLimpar(sPasta & "lixo")
+        c.nDias = 0
+        Using s As New SmtpSink(0)
+            c.EmailUse = True : c.EmailSMTP = "127.0.0.1" : c.EmailPort = s.Porta
+            c.EmailLogin = "backup@example.com" : c.EmailDestino = "admin@example.com"
+            Dim sMsg As String = Correr(c)
+            Assert.True(File.Exists(sPasta & "bk/Compras.BAK"), sMsg)
+            Using z = Ionic.Zip.ZipFile.Read(sPasta & "z_" & Now.ToString("yyyyMMdd") & ".zip")
+                z.Password = "zipsenha"
+                Dim m As New MemoryStream
+                z("a.txt").Extract(m)
+                Assert.Equal("aaa", Text.Encoding.ASCII.GetString(m.ToArray()))
+            End Using
+            Assert.Equal("bbb", File.ReadAllText(sPasta & "destino/b.txt"))
+            Assert.Empty(Directory.GetFiles(sPasta & "lixo"))
+            Dim sMail As String = Nothing
+            Assert.True(s.Mensagens.TryDequeue(sMail))
+            Assert.Contains("Subject: Copias", sMail)
+            For Each sSecao In {"[BACKUP T-SQL]", "[CRIAR ZIP]", "[COPIAR FICHEIROS]", "[ELIMINAR FICHEIROS]"}
+                Assert.Contains(sSecao, sMail)
+            Next
+            Assert.Contains("Envio de email p/ admin@example.com efectuado com sucesso", sMsg)
+        End Using
+
+        c.EmailUse = False
+        Assert.Contains("Copia de 0 Ficheiro(s)", Correr(c))
+    End Sub
+
+    <Fact>
+    Public Sub Processo_EnviaPorFtp_ERecusaLoginErrado()
+        Dim sPasta As String = NovaPasta()
+        Dim c = Copias(sPasta)
+        c.CloudTipo = ClsConfigCopy.enumCloud.Ftp
+        c.CloudDestino = "ftp://" & ServidorFtp()(0)
+        c.CloudUser = FtpLogin : c.CloudSenha = FtpSenha
+        Dim sMsg As String = Correr(c)
+        Assert.Contains("[USAR FTP]", sMsg)
+        Assert.Equal("aaa", File.ReadAllText(ServidorFtp()(1) & "a.txt"))
+        c.CloudSenha = "errada"
+        Dim passos As New List(Of String)
+        Assert.Contains("Erro no FTP", Correr(c, passos))
+        Assert.Contains(passos, Function(p) p.StartsWith("[USAR FTP] ERRO"))
+    End Sub
+
+    <Fact>
+    Public Sub Processo_EnviaParaAzure()
+        Dim sPasta As String = NovaPasta()
+        Dim c = Copias(sPasta)
+        c.CloudTipo = ClsConfigCopy.enumCloud.Azure
+        c.CloudDestino = "partilha\backups"
+        c.CloudUser = "conta"
+        c.CloudSenha = "abcd;FileEndpoint=http://" & ServidorAzure()(0) & "/conta"
+        Dim sMsg As String = Correr(c)
+        Assert.Contains("Total de Ficheiros AZURE = 2", sMsg)
+        Assert.Equal("bbb", File.ReadAllText(ServidorAzure()(1) & "conta/partilha/backups/b.txt"))
+    End Sub
+
+    <Fact>
+    Public Sub Processo_EnviaParaS3_LimpaECalculaOEspaco()
+        Dim sPasta As String = NovaPasta()
+        Dim c = Copias(sPasta)
+        c.CloudTipo = ClsConfigCopy.enumCloud.s3
+        c.S3EndPoint = "http://" & ServidorS3()
+        c.S3AccessKey = "teste" : c.S3Secretkey = "teste"
+        c.S3Bucket = "balde"
+        c.S3Pasta = "copias"
+        c.S3Deldays = 1
+        Dim cfgS3 As New Amazon.S3.AmazonS3Config With {.ServiceURL = c.S3EndPoint, .ForcePathStyle = True}
+        Using s3 As New Amazon.S3.AmazonS3Client("teste", "teste", cfgS3)
+            s3.PutBucket("balde")
+            File.WriteAllText(RelogioS3, "-3d")
+            s3.PutObject(New Amazon.S3.Model.PutObjectRequest With {.BucketName = "balde", .Key = "copias/velho.txt", .ContentBody = "velho"})
+            File.WriteAllText(RelogioS3, "+0")
+            Dim sMsg As String = Correr(c)
+            Assert.Contains("[FIM ENVIAR S3]", sMsg)
+            Dim chaves = s3.ListObjects("balde").S3Objects.Select(Function(o) o.Key).ToList()
+            Assert.Contains("copias/a.txt", chaves)
+            Assert.DoesNotContain("copias/velho.txt", chaves)
+            Assert.Contains("Nº de ficheiros removidos :1", sMsg)
+            Assert.Contains("Espaço em uso S3 :6 bytes", sMsg)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Processo_CaminhosDeErro()
+        Dim sPasta As String = NovaPasta()
+        Dim c = Copias(sPasta)
+        File.Delete(sPasta & "origem/a.txt") : File.Delete(sPasta & "origem/b.txt")
+        c.CloudTipo = ClsConfigCopy.enumCloud.Ftp
+        c.CloudDestino = "ftp://127.0.0.1:" & PortaLivre()
+        c.EmailUse = True : c.EmailSMTP = "127.0.0.1" : c.EmailPort = PortaLivre()
+        c.EmailLogin = "backup@example.com" : c.EmailDestino = "admin@example.com"
+        Dim sMsg As String = Correr(c)
+        Assert.Contains("Não havia ficheiros para copiar...", sMsg)
+        Assert.DoesNotContain("[USAR FTP]", sMsg)
+        Assert.Contains("Falha ao tentar enviar email: ", sMsg)
+    End Sub
+
+    <Fact>
+    Public Sub Email_SoComErroOuSoComSucesso()
+        Dim sPasta As String = NovaPasta()
+        Using s As New SmtpSink(0)
+            Dim c = Copias(sPasta)
+            c.EmailUse = True : c.EmailSMTP = "127.0.0.1" : c.EmailPort = s.Porta
+            c.EmailLogin = "backup@example.com" : c.EmailDestino = "admin@example.com"
+            c.EmailOnlyIfError = True
+            Correr(c)
+            Assert.True(s.Mensagens.IsEmpty)
+            File.Delete(sPasta & "origem/a.txt") : File.Delete(sPasta & "origem/b.txt")
+            Correr(c)
+            Dim sMail As String = Nothing
+            Assert.True(s.Mensagens.TryDequeue(sMail))
+            Assert.Contains("Subject: Copias - Erro(s)", sMail)
+            c.EmailOnlyIfError = False : c.EmailOnlyIfOK = True
+            Correr(c)
+            Assert.True(s.Mensagens.IsEmpty)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GerarNextDate_Regras()
+        Dim c As New ClsConfigCopy("1")
+        Dim hoje As Date = Today
+        c.ShedulerType = 1 : c.ShedulerDay = "3" : c.ShedulerHora = "23:59"
+        c.GerarNextDate()
+        Assert.Equal(hoje, c.ShedulerDate)
+        c.GerarNextDate()
+        Assert.Equal(hoje.AddDays(3), c.ShedulerDate)
+
+        c = New ClsConfigCopy("1")
+        c.ShedulerType = 2 : c.ShedulerHora = "23:59"
+        Dim mascara As Char() = "0000000".ToCharArray()
+        mascara(CInt(hoje.AddDays(2).DayOfWeek)) = "1"c
+        c.ShedulerDay = New String(mascara)
+        c.GerarNextDate()
+        Assert.Equal(hoje.AddDays(2), c.ShedulerDate)
+        c.GerarNextDate()
+        Assert.Equal(hoje.AddDays(9), c.ShedulerDate)
+
+        c = New ClsConfigCopy("1")
+        c.ShedulerType = -1 : c.ShedulerDay = "31" : c.ShedulerHora = "23:59"
+        c.GerarNextDate()
+        Dim esperado As Date = DateSerial(hoje.Year, hoje.Month, 31)
+        If hoje.Day > 31 Then esperado = esperado.AddMonths(1)
+        Assert.Equal(esperado, c.ShedulerDate)
+    End Sub
+
+End Class
