@@ -33,7 +33,7 @@ Public Class frmHist
             ' The log is read as Unicode plain text, and the delete button writes it back with the
             ' same path and encoding. If loading fails, the viewer shows the error message instead
             ' of the log.
-            verHist.LoadFile(My.Application.Info.DirectoryPath & "\" & "HistSS" & ".txt", RichTextBoxStreamType.UnicodePlainText)
+            verHist.Text = IO.File.ReadAllText(My.Application.Info.DirectoryPath & "\" & "HistSS" & ".txt", System.Text.Encoding.Unicode)
         Catch ex As Exception
             verHist.Text = ex.Message
         End Try
@@ -72,7 +72,9 @@ Public Class frmHist
             ' Searches backwards from the caret for the previous "GRAVADO EM" and selects it. The
             ' search ignores case because MatchCase is not set. If nothing is found the selection
             ' stays where it was.
-            .Find("GRAVADO EM", .SelectionStart, RichTextBoxFinds.Reverse)
+            ' Mono's Find does not select the match, so it is selected here.
+            Dim iPos As Integer = .Find("GRAVADO EM", 0, .SelectionStart, RichTextBoxFinds.Reverse)
+            If iPos >= 0 Then .Select(iPos, 10)
             ' HOME moves the caret to the start of the line holding the match. SendKeys only
             ' reaches verHist because it has the focus.
             SendKeys.Send("{HOME}")

@@ -57,15 +57,25 @@ End Module
 ''' </summary>
 Class RespostaDialogos
     Implements IDisposable
-    Public ReadOnly Textos As New List(Of String)
+    Public ReadOnly Textos As New Concurrent.ConcurrentQueue(Of String)
+    Private ReadOnly m_Respondidos As New HashSet(Of Windows.Forms.Form)
     Private ReadOnly m_Timer As New Windows.Forms.Timer With {.Interval = 100}
 
     Sub New(resposta As Windows.Forms.DialogResult)
         AddHandler m_Timer.Tick, Sub()
                                      For Each f In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList()
-                                         If f.Modal AndAlso f.Visible Then
-                                             Textos.Add(TextoDe(f))
-                                             f.DialogResult = resposta
+                                         If f.Modal AndAlso f.Visible AndAlso Not m_Respondidos.Contains(f) Then
+                                             m_Respondidos.Add(f)
+                                             ' A dialog shown from a worker thread is answered on its own thread.
+                                             If f.InvokeRequired Then
+                                                 f.BeginInvoke(Sub()
+                                                                   Textos.Enqueue(TextoDe(f))
+                                                                   f.DialogResult = resposta
+                                                               End Sub)
+                                             Else
+                                                 Textos.Enqueue(TextoDe(f))
+                                                 f.DialogResult = resposta
+                                             End If
                                          End If
                                      Next
                                  End Sub

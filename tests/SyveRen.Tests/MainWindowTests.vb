@@ -1,5 +1,6 @@
 Imports EvmeLia.Classes.Geral
 
+<Collection("Pasta do programa")>
 Public Class MainWindowTests
 
     <Fact>
