@@ -128,6 +128,33 @@ Public Class PipelineTests
     End Sub
 
     <Fact>
+    Public Sub RepositorioS3Copia_EnviaELimpa()
+        Dim sPasta As String = NovaPasta()
+        Dim c = Copias(sPasta)
+        c.S3EndPoint = "http://" & ServidorS3()
+        c.S3AccessKey = "teste" : c.S3Secretkey = "teste"
+        c.S3Bucket = "balde2" : c.S3Pasta = "copia" : c.S3Deldays = 1
+        Using s3 As New Amazon.S3.AmazonS3Client("teste", "teste", New Amazon.S3.AmazonS3Config With {.ServiceURL = c.S3EndPoint, .ForcePathStyle = True})
+            s3.PutBucket("balde2")
+            File.WriteAllText(RelogioS3, "-3d")
+            s3.PutObject(New Amazon.S3.Model.PutObjectRequest With {.BucketName = "balde2", .Key = "copia/velho.txt", .ContentBody = "velho"})
+            File.WriteAllText(RelogioS3, "+0")
+            Dim o As New ClsSendRepositorioS3Copia(c)
+            Dim fim As New Threading.ManualResetEvent(False)
+            AddHandler o.OnStop, Sub(bErro, sMsg) fim.Set()
+            AddHandler o.OnDeleteStop, Sub(bErro, sMsg) fim.Set()
+            o.DoSendFilesS3()
+            Assert.True(fim.WaitOne(30000))
+            fim.Reset()
+            o.DoCleanFilesS3()
+            Assert.True(fim.WaitOne(30000))
+            Dim chaves = s3.ListObjects("balde2").S3Objects.Select(Function(x) x.Key).ToList()
+            Assert.Contains("copia/a.txt", chaves)
+            Assert.DoesNotContain("copia/velho.txt", chaves)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Processo_CaminhosDeErro()
         Dim sPasta As String = NovaPasta()
         Dim c = Copias(sPasta)
