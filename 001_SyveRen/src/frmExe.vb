@@ -625,7 +625,7 @@ Public Class frmExe
         Catch ex As Exception
             Me.Invoke(New DisplayInfoDelegate(AddressOf DisplayResults), String.Format("Ready(last error: {0})", ex.Message))
             bErroExecutar = True
-            ConcluirCancelamentoSemMsg()
+            Me.Invoke(New MethodInvoker(AddressOf ConcluirCancelamentoSemMsg))
         Finally
             If connection IsNot Nothing Then
                 connection.Close()
@@ -1355,10 +1355,12 @@ Public Class frmExe
 
             End Using
         Catch ex As Exception
-            DisplayResults(String.Format("Erro enquanto compactava : {0}", ex.Message))
+            ' This runs on the worker thread: the screen is reached through Invoke (Mono's X11
+            ' driver can hang on a control touched from another thread).
+            Me.Invoke(New DisplayInfoDelegate(AddressOf DisplayResults), String.Format("Erro enquanto compactava : {0}", ex.Message))
 
             bErroExecutar = True
-            ConcluirCancelamentoSemMsg()
+            Me.Invoke(New MethodInvoker(AddressOf ConcluirCancelamentoSemMsg))
         End Try
     End Sub
 

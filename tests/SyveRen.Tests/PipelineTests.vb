@@ -101,6 +101,16 @@ Public Class PipelineTests
         Assert.Equal("bbb", File.ReadAllText(ServidorAzure()(1) & "conta/partilha/backups/b.txt"))
     End Sub
 
+    ''' <summary>The configuration's bucket, holding "velho.txt" under its folder, stored 3 days ago.</summary>
+    Private Shared Function BaldeComObjetoVelho(c As ClsConfigCopy) As Amazon.S3.AmazonS3Client
+        Dim s3 As New Amazon.S3.AmazonS3Client(c.S3AccessKey, c.S3Secretkey, New Amazon.S3.AmazonS3Config With {.ServiceURL = c.S3EndPoint, .ForcePathStyle = True})
+        s3.PutBucket(c.S3Bucket)
+        File.WriteAllText(RelogioS3, "-3d")
+        s3.PutObject(New Amazon.S3.Model.PutObjectRequest With {.BucketName = c.S3Bucket, .Key = c.S3Pasta & "/velho.txt", .ContentBody = "velho"})
+        File.WriteAllText(RelogioS3, "+0")
+        Return s3
+    End Function
+
     <Fact>
     Public Sub Processo_EnviaParaS3_LimpaECalculaOEspaco()
         Dim sPasta As String = NovaPasta()
@@ -111,12 +121,7 @@ Public Class PipelineTests
         c.S3Bucket = "balde"
         c.S3Pasta = "copias"
         c.S3Deldays = 1
-        Dim cfgS3 As New Amazon.S3.AmazonS3Config With {.ServiceURL = c.S3EndPoint, .ForcePathStyle = True}
-        Using s3 As New Amazon.S3.AmazonS3Client("teste", "teste", cfgS3)
-            s3.PutBucket("balde")
-            File.WriteAllText(RelogioS3, "-3d")
-            s3.PutObject(New Amazon.S3.Model.PutObjectRequest With {.BucketName = "balde", .Key = "copias/velho.txt", .ContentBody = "velho"})
-            File.WriteAllText(RelogioS3, "+0")
+        Using s3 = BaldeComObjetoVelho(c)
             Dim sMsg As String = Correr(c)
             Assert.Contains("[FIM ENVIAR S3]", sMsg)
             Dim chaves = s3.ListObjects("balde").S3Objects.Select(Function(o) o.Key).ToList()
@@ -134,11 +139,7 @@ Public Class PipelineTests
         c.S3EndPoint = "http://" & ServidorS3()
         c.S3AccessKey = "teste" : c.S3Secretkey = "teste"
         c.S3Bucket = "balde2" : c.S3Pasta = "copia" : c.S3Deldays = 1
-        Using s3 As New Amazon.S3.AmazonS3Client("teste", "teste", New Amazon.S3.AmazonS3Config With {.ServiceURL = c.S3EndPoint, .ForcePathStyle = True})
-            s3.PutBucket("balde2")
-            File.WriteAllText(RelogioS3, "-3d")
-            s3.PutObject(New Amazon.S3.Model.PutObjectRequest With {.BucketName = "balde2", .Key = "copia/velho.txt", .ContentBody = "velho"})
-            File.WriteAllText(RelogioS3, "+0")
+        Using s3 = BaldeComObjetoVelho(c)
             Dim o As New ClsSendRepositorioS3Copia(c)
             Dim fim As New Threading.ManualResetEvent(False)
             AddHandler o.OnStop, Sub(bErro, sMsg) fim.Set()
