@@ -10,7 +10,7 @@ runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tool
 # moto_server (S3) lives in the machine's Python.
 [ -d "$HOME/.pyenv/shims" ] && export PATH="$PATH:$HOME/.pyenv/shims"
 export MONO_IOMAP=all MONO_EVENTLOG_TYPE="local:$PWD/build/eventlog"
-run=(mono "$runner" build/SyveRen.Tests.dll -noshadow -parallel none)
+run=(timeout 1500 mono "$runner" build/SyveRen.Tests.dll -noshadow -parallel none)
 [ -n "${DISPLAY:-}" ] || run=(xvfb-run -a -s "-screen 0 1280x1024x24" "${run[@]}")
 "${run[@]}" 2>&1 | tee build/tests.log
 rc=${PIPESTATUS[0]}
