@@ -101,8 +101,14 @@ Public Class PipelineTests
         Assert.Equal("bbb", File.ReadAllText(ServidorAzure()(1) & "conta/partilha/backups/b.txt"))
     End Sub
 
-    ''' <summary>The configuration's bucket, holding "velho.txt" under its folder, stored 3 days ago.</summary>
-    Private Shared Function BaldeComObjetoVelho(c As ClsConfigCopy) As Amazon.S3.AmazonS3Client
+    ''' <summary>
+    ''' Points the configuration at moto_server's bucket sBalde, folder sPasta, cleaning after one day;
+    ''' the bucket holds "velho.txt" in that folder, stored 3 days ago.
+    ''' </summary>
+    Private Shared Function BaldeComObjetoVelho(c As ClsConfigCopy, sBalde As String, sPasta As String) As Amazon.S3.AmazonS3Client
+        c.S3EndPoint = "http://" & ServidorS3()
+        c.S3AccessKey = "teste" : c.S3Secretkey = "teste"
+        c.S3Bucket = sBalde : c.S3Pasta = sPasta : c.S3Deldays = 1
         Dim s3 As New Amazon.S3.AmazonS3Client(c.S3AccessKey, c.S3Secretkey, New Amazon.S3.AmazonS3Config With {.ServiceURL = c.S3EndPoint, .ForcePathStyle = True})
         s3.PutBucket(c.S3Bucket)
         File.WriteAllText(RelogioS3, "-3d")
@@ -116,12 +122,7 @@ Public Class PipelineTests
         Dim sPasta As String = NovaPasta()
         Dim c = Copias(sPasta)
         c.CloudTipo = ClsConfigCopy.enumCloud.s3
-        c.S3EndPoint = "http://" & ServidorS3()
-        c.S3AccessKey = "teste" : c.S3Secretkey = "teste"
-        c.S3Bucket = "balde"
-        c.S3Pasta = "copias"
-        c.S3Deldays = 1
-        Using s3 = BaldeComObjetoVelho(c)
+        Using s3 = BaldeComObjetoVelho(c, "balde", "copias")
             Dim sMsg As String = Correr(c)
             Assert.Contains("[FIM ENVIAR S3]", sMsg)
             Dim chaves = s3.ListObjects("balde").S3Objects.Select(Function(o) o.Key).ToList()
@@ -136,10 +137,7 @@ Public Class PipelineTests
     Public Sub RepositorioS3Copia_EnviaELimpa()
         Dim sPasta As String = NovaPasta()
         Dim c = Copias(sPasta)
-        c.S3EndPoint = "http://" & ServidorS3()
-        c.S3AccessKey = "teste" : c.S3Secretkey = "teste"
-        c.S3Bucket = "balde2" : c.S3Pasta = "copia" : c.S3Deldays = 1
-        Using s3 = BaldeComObjetoVelho(c)
+        Using s3 = BaldeComObjetoVelho(c, "balde2", "copia")
             Dim o As New ClsSendRepositorioS3Copia(c)
             Dim fim As New Threading.ManualResetEvent(False)
             AddHandler o.OnStop, Sub(bErro, sMsg) fim.Set()
