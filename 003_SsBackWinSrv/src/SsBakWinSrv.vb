@@ -189,6 +189,15 @@ Public Class SsBakWinSrv
     End Sub
 
     ''' <summary>
+    ''' The service's own stop. Under Mono there is no service manager: ServiceBase.Stop only runs
+    ''' OnStop and the mono-service host goes on, so the host is asked with SIGTERM, on which it runs
+    ''' OnStop and ends, as the service manager ends a service that stops itself.
+    ''' </summary>
+    Public Shadows Sub [Stop]()
+        If Type.GetType("Mono.Runtime") Is Nothing Then MyBase.Stop() Else Process.Start("kill", "-TERM " & Process.GetCurrentProcess.Id).WaitForExit()
+    End Sub
+
+    ''' <summary>
     ''' Tmr stays off for the whole scan and is re-enabled only after the last job has been checked.
     ''' The period is therefore five minutes plus the time the jobs take.
     ''' </summary>

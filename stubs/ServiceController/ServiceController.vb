@@ -3,7 +3,8 @@
 ' program of a service comes from the appSettings entry named after the service (a path relative
 ' to the desktop program's folder); a service with no entry is not installed. Start runs that
 ' program under mono-service with the lock file "<program>.lock", Status reads that lock file and
-' whether its process lives, Stop sends it SIGTERM, on which mono-service runs the service's OnStop.
+' whether its process lives (Start first removes a lock file whose process is gone), Stop sends
+' it SIGTERM, on which mono-service runs the service's OnStop.
 Imports System.Configuration
 Imports System.IO
 
@@ -55,6 +56,8 @@ Namespace Global.System.ServiceProcess
         Public Sub Start()
             Dim sProg As String = Programa
             If ProcessoID() > 0 Then Throw New InvalidOperationException("An instance of the service is already running.")
+            ' A lock file left by a process that is gone would stop mono-service from starting.
+            File.Delete(sProg & ".lock")
             Process.Start("mono-service", String.Format("-l:""{0}.lock"" -d:""{1}"" ""{0}""", sProg, Path.GetDirectoryName(sProg))).WaitForExit()
         End Sub
 

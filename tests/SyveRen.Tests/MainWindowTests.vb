@@ -38,6 +38,10 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub Ligar_ArrancaEParaOServico()
+        ' A lock file left by a service process that is gone.
+        Dim p As Process = Process.Start("true")
+        p.WaitForExit()
+        File.WriteAllText(Path.Combine(PastaProgramas(), "SsBackWinSrv.exe.lock"), p.Id & vbLf)
         Dim f As New SyveRen.frmMain(False)
         Dim lbl As Windows.Forms.Label = Campo(f, "lblStatusSrv")
         Try
@@ -48,6 +52,33 @@ Public Class MainWindowTests
             Assert.True(EsperarAte(Function() lbl.Text.Contains("Stopped"), 20), lbl.Text)
         Finally
             Dim sLock As String = Path.Combine(PastaProgramas(), "SsBackWinSrv.exe.lock")
+            If File.Exists(sLock) Then Process.Start("kill", "-TERM " & File.ReadAllText(sLock).Trim()).WaitForExit()
+            f.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Servico_ParaSozinhoNoPrimeiroTick_TerminaOProcesso()
+        Dim sLock As String = Path.Combine(PastaProgramas(), "SsBackWinSrv.exe.lock")
+        Dim f As New SyveRen.frmMain(False)
+        Dim lbl As Windows.Forms.Label = Campo(f, "lblStatusSrv")
+        ' The service's clock runs 100 times faster (libfaketime): its first 5-minute tick, at which
+        ' the ended licence stops it, comes after about 3 seconds.
+        Environment.SetEnvironmentVariable("LD_PRELOAD", LibFaketime())
+        Environment.SetEnvironmentVariable("FAKETIME", "+0 x100")
+        Try
+            Clicar(f, "btGoLigar_Click")
+            Environment.SetEnvironmentVariable("LD_PRELOAD", Nothing)
+            Assert.True(EsperarAte(Function() lbl.Text.Contains("Running"), 20), lbl.Text)
+            Dim pid As Integer = CInt(File.ReadAllText(sLock).Trim())
+            Assert.True(EsperarAte(Function() Not File.Exists(sLock), 60), "o serviço não terminou")
+            Assert.True(EsperarAte(Function() Process.GetProcesses().All(Function(p) p.Id <> pid), 10))
+            ' Desligar reads the status again, and finds the service stopped.
+            Clicar(f, "btGoLigar_Click")
+            Assert.True(EsperarAte(Function() lbl.Text.Contains("Stopped"), 20), lbl.Text)
+        Finally
+            Environment.SetEnvironmentVariable("LD_PRELOAD", Nothing)
+            Environment.SetEnvironmentVariable("FAKETIME", Nothing)
             If File.Exists(sLock) Then Process.Start("kill", "-TERM " & File.ReadAllText(sLock).Trim()).WaitForExit()
             f.Dispose()
         End Try

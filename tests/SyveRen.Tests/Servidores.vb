@@ -18,7 +18,7 @@ Module Servidores
     ' test can store an object dated in the past.
     Public ReadOnly RelogioS3 As String = Path.GetTempFileName()
     Private ReadOnly m_S3 As New Lazy(Of String())(Function() Arrancar("moto_server", "-H 127.0.0.1 -p {0}",
-        New Dictionary(Of String, String) From {{"LD_PRELOAD", "/usr/lib/x86_64-linux-gnu/faketime/libfaketimeMT.so.1"},
+        New Dictionary(Of String, String) From {{"LD_PRELOAD", LibFaketime()},
                                                 {"FAKETIME_TIMESTAMP_FILE", RelogioS3}, {"FAKETIME_NO_CACHE", "1"}}))
 
     ''' <summary>The FTP server (pyftpdlib): its address and the folder it writes to.</summary>
@@ -42,6 +42,11 @@ Module Servidores
         File.WriteAllText(RelogioS3, "+0")
         Iniciar(sPrograma, String.Format(sArgs, nPorta, sPasta), nPorta, ambiente)
         Return {"127.0.0.1:" & nPorta, sPasta}
+    End Function
+
+    ''' <summary>libfaketime of this machine's architecture, from Debian's multiarch folder.</summary>
+    Function LibFaketime() As String
+        Return Directory.GetDirectories("/usr/lib", "*-linux-gnu").Select(Function(d) d & "/faketime/libfaketimeMT.so.1").First(AddressOf File.Exists)
     End Function
 
     Function PortaLivre() As Integer
