@@ -625,7 +625,6 @@ Public Class frmExe
         Catch ex As Exception
             Me.Invoke(New DisplayInfoDelegate(AddressOf DisplayResults), String.Format("Ready(last error: {0})", ex.Message))
             bErroExecutar = True
-            Me.Invoke(New MethodInvoker(AddressOf ConcluirCancelamentoSemMsg))
         Finally
             If connection IsNot Nothing Then
                 connection.Close()
@@ -965,9 +964,9 @@ Public Class frmExe
                     sListaFiles(iTamanho) = sProcessFile
                     iTamanho += 1
                 Else
-                    Dim sStr() As String = sProcessFile.Split("\")
+                    Dim sStr() As String = sProcessFile.Split("\"c, "/"c)
                     Dim sFicheiro As String = sStr(sStr.Length - 1)
-                    ' The folder is the path minus the pattern and its backslash. For example,
+                    ' The folder is the path minus the pattern and its separator. For example,
                     ' C:\Bk\*.BAK (11 characters) minus 5 + 1 leaves C:\Bk.
                     For Each foundFile As String In Directory.GetFiles(sProcessFile.Substring(0, sProcessFile.Length - (sFicheiro.Length + 1)), sFicheiro)
                         ReDim Preserve sListaFiles(iTamanho)
@@ -1322,7 +1321,7 @@ Public Class frmExe
                                 zip.AddDirectory(.CfgLinha(m_IndiceCfg).FilesZIP(nFileItem), .CfgLinha(m_IndiceCfg).FilesZIP(nFileItem))
 
                             Else
-                                Dim sStr() As String = .CfgLinha(m_IndiceCfg).FilesZIP(nFileItem).Split("\")
+                                Dim sStr() As String = .CfgLinha(m_IndiceCfg).FilesZIP(nFileItem).Split("\"c, "/"c)
                                 Dim sFolderName As String = sStr(sStr.Count - 1)
                                 zip.AddDirectory(.CfgLinha(m_IndiceCfg).FilesZIP(nFileItem), sFolderName)
                             End If
@@ -1334,12 +1333,12 @@ Public Class frmExe
                                 zip.AddFile(.CfgLinha(m_IndiceCfg).FilesZIP(nFileItem), "")
                             End If
                         Else 'AAAA*.*
-                            Dim sStr() As String = Split(.CfgLinha(m_IndiceCfg).FilesZIP(nFileItem), "\")
+                            Dim sStr() As String = .CfgLinha(m_IndiceCfg).FilesZIP(nFileItem).Split("\"c, "/"c)
                             Dim sFicheiro As String = sStr(sStr.Length - 1)
                             If .CfgLinha(m_IndiceCfg).IncPastaZip Then
-                                zip.AddFiles(IO.Directory.GetFiles(.CfgLinha(m_IndiceCfg).FilesZIP(nFileItem).Replace("\" & sFicheiro, ""), sFicheiro))
+                                zip.AddFiles(IO.Directory.GetFiles(.CfgLinha(m_IndiceCfg).FilesZIP(nFileItem).Substring(0, .CfgLinha(m_IndiceCfg).FilesZIP(nFileItem).Length - (sFicheiro.Length + 1)), sFicheiro))
                             Else
-                                zip.AddFiles(IO.Directory.GetFiles(.CfgLinha(m_IndiceCfg).FilesZIP(nFileItem).Replace("\" & sFicheiro, ""), sFicheiro), False, "")
+                                zip.AddFiles(IO.Directory.GetFiles(.CfgLinha(m_IndiceCfg).FilesZIP(nFileItem).Substring(0, .CfgLinha(m_IndiceCfg).FilesZIP(nFileItem).Length - (sFicheiro.Length + 1)), sFicheiro), False, "")
                             End If
                         End If
                     Next
@@ -1352,6 +1351,8 @@ Public Class frmExe
                 SetProgressBars()
                 AddHandler zip.SaveProgress, AddressOf SaveZipProgress
                 zip.Save(m_FicheiroZIP)
+                ' A cancel stops Save (SaveZipProgress) and the run ends here, on the UI thread.
+                If isCanceling Then Me.Invoke(New MethodInvoker(AddressOf ConcluirCancelamentoComMsg))
 
             End Using
         Catch ex As Exception
@@ -1535,7 +1536,7 @@ Public Class frmExe
                     sListaFiles(iTamanho) = sProcessFile
                     iTamanho += 1
                 Else
-                    Dim sStr() As String = sProcessFile.Split("\")
+                    Dim sStr() As String = sProcessFile.Split("\"c, "/"c)
                     Dim sFicheiro As String = sStr(sStr.Length - 1)
                     For Each foundFile As String In Directory.GetFiles(sProcessFile.Substring(0, sProcessFile.Length - (sFicheiro.Length + 1)), sFicheiro)
                         ReDim Preserve sListaFiles(iTamanho)

@@ -39,9 +39,9 @@ Public Class frmHist
         End Try
         With verHist
             .Focus()
-            ' Ctrl+End goes to the focused control, so Focus must come first. This leaves the
-            ' caret and view at the end of the log.
-            SendKeys.Send("^{END}")
+            ' This leaves the caret and view at the end of the log (Ctrl+End, which Mono's
+            ' RichTextBox does not act on).
+            .Select(.TextLength, 0)
         End With
     End Sub
     Private Sub frmCFG_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
@@ -87,7 +87,7 @@ Public Class frmHist
 
         With verHist
             .Focus()
-            SendKeys.Send("^{END}")
+            .Select(.TextLength, 0)
         End With
     End Sub
 #End Region

@@ -23,15 +23,18 @@ Public Class ExecutionTests
         c.PastaBackup = sPasta & "bk"
         Directory.CreateDirectory(c.PastaBackup)
         c.PrefixoBackup = "![D]_"
+        File.WriteAllText(c.PastaBackup & "/nota.txt", "n")
         Directory.CreateDirectory(sPasta & "origem")
         File.WriteAllText(sPasta & "origem/a.txt", "aaa")
         File.WriteAllText(sPasta & "origem/b.txt", "bbb")
-        c.AddFileZIP(sPasta & "origem/a.txt")
-        c.AddFileZIP(sPasta & "origem/b.txt")
+        ' A folder and a pattern, in the ZIP and in the copy.
+        c.AddFileZIP(sPasta & "origem")
+        c.AddFileZIP(sPasta & "bk/*.BAK")
         c.FicheiroZIP = sPasta & "z_![D].zip"
         c.SenhaZIP = "zipsenha"
         c.IncPastaZip = False
         c.AddFileCopy(sPasta & "origem")
+        c.AddFileCopy(sPasta & "bk/*.BAK")
         c.PastaCopy = sPasta & "destino"
         c.CpyDiferencial = True
         Directory.CreateDirectory(c.PastaCopy)
@@ -60,7 +63,7 @@ Public Class ExecutionTests
         Using d As New RespostaDialogos(DialogResult.OK)
             Clicar(f, "ButtonExecutar")
             Assert.True(EsperarAte(Function() d.Textos.Any(Function(t) t.Contains("Process")), 120), "a execução não terminou")
-            ' A failed step can still close with a second dialog: it is answered too.
+            ' Waits a moment more, so that a second closing dialog would be seen too.
             EsperarAte(Function() False, 1)
             Return String.Join("|", d.Textos) & "|" & CType(Campo(f, "InfMsg"), Control).Text
         End Using
@@ -84,9 +87,12 @@ Public Class ExecutionTests
             Assert.Contains(" " & sBase & " > ", sEcra)
         Next
         Using z = Ionic.Zip.ZipFile.Read(sPasta & "z_" & sDia & ".zip")
-            Assert.True(z("b.txt").UsesEncryption)
+            Assert.True(z("origem/b.txt").UsesEncryption)
+            Assert.Equal({"origem/", "origem/a.txt", "origem/b.txt", sDia & "_Vendas.BAK", sDia & "_Vendas2.BAK"}.OrderBy(Function(n) n), z.EntryFileNames.OrderBy(Function(n) n))
         End Using
         Assert.Equal("aaa", File.ReadAllText(sPasta & "destino/a.txt"))
+        Assert.True(File.Exists(sPasta & "destino/" & sDia & "_Vendas2.BAK"))
+        Assert.False(File.Exists(sPasta & "destino/nota.txt"))
         Assert.Empty(Directory.GetFiles(sPasta & "lixo"))
         Assert.Contains("EXECUÇÃO A PEDIDO DO UTILIZADOR", Historial().Substring(nAntes))
 
@@ -100,7 +106,7 @@ Public Class ExecutionTests
         Dim sPasta As String = NovaPasta()
         Dim c = Configuracao(sPasta)
         c.CloudTipo = ClsConfigCopy.enumCloud.Ftp
-        c.AddFileFTP(sPasta & "origem")
+        c.AddFileFTP(sPasta & "origem/*.txt")
         c.CloudDestino = "ftp://" & ServidorFtp()(0)
         c.CloudUser = FtpLogin : c.CloudSenha = FtpSenha
         c.EmailUse = True : c.EmailSMTP = "127.0.0.1"
@@ -126,7 +132,7 @@ Public Class ExecutionTests
         Gravar(c)
         Dim f = Abrir(False)
         Dim sEcra As String = Executar(f)
-        Assert.Contains("Processo terminou com erros...", sEcra)
+        Assert.Single(Text.RegularExpressions.Regex.Matches(sEcra, "Processo terminou com erros\.\.\."))
         Assert.Contains("Database 'Nada' does not exist.", sEcra)
         Assert.False(File.Exists(sPasta & "z_" & Now.ToString("yyyyMMdd") & ".zip"))
         f.Dispose()
@@ -138,6 +144,28 @@ Public Class ExecutionTests
         Assert.Contains("Processo terminou com erros...", Executar(f))
         Assert.False(File.Exists(sPasta & "destino/a.txt"))
         f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Cancelar_DuranteOZip_TerminaAExecucao()
+        Dim sPasta As String = NovaPasta()
+        Dim dados(99999999) As Byte
+        Dim r As New Random(1)
+        r.NextBytes(dados)
+        Dim c = Configuracao(sPasta)
+        File.WriteAllBytes(sPasta & "origem/grande.bin", dados)
+        Gravar(c)
+        Dim f = Abrir(False)
+        Using d As New RespostaDialogos(DialogResult.Yes)
+            Clicar(f, "ButtonExecutar")
+            Assert.True(EsperarAte(Function() CType(Campo(f, "InfoItem"), Control).Text.Contains("grande.bin"), 60), "o ZIP não começou")
+            f.Close()
+            Assert.True(EsperarAte(Function() d.Textos.Any(Function(t) t.Contains("Processo cancelado por sua ordem...")), 60), String.Join("|", d.Textos))
+            Assert.Contains("Pretende interromper esta operação?", d.Textos.First())
+        End Using
+        Assert.False(File.Exists(sPasta & "destino/a.txt"))
+        f.Close()
+        Assert.True(f.IsDisposed)
     End Sub
 
     <Fact>
@@ -159,7 +187,6 @@ Public Class ExecutionTests
         EsperarAte(Function() False, 1)
         Dim v As RichTextBox = Campo(f, "verHist")
         Assert.Contains("GRAVADO EM 2026-01-02", v.Text)
-        v.SelectionStart = v.TextLength
         Clicar(f, "btGoUP_Click")
         EsperarAte(Function() False, 1)
         Assert.Equal("GRAVADO EM 2026-01-02", v.Lines(v.GetLineFromCharIndex(v.SelectionStart)))

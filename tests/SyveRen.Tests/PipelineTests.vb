@@ -23,7 +23,7 @@ Public Class PipelineTests
         c.AddFileCopy(sPasta & "origem")
         c.PastaCopy = sPasta & "destino"
         Directory.CreateDirectory(c.PastaCopy)
-        c.AddFileFTP(sPasta & "origem")
+        c.AddFileFTP(sPasta & "origem/*.txt")
         c.CloudTipo = ClsConfigCopy.enumCloud.None
         Return c
     End Function
@@ -36,8 +36,11 @@ Public Class PipelineTests
         c.AddBD("Compras")
         c.PastaBackup = sPasta & "bk"
         Directory.CreateDirectory(c.PastaBackup)
-        c.AddFileZIP(sPasta & "origem/a.txt")
-        c.AddFileZIP(sPasta & "origem/b.txt")
+        File.WriteAllText(c.PastaBackup & "/nota.txt", "n")
+        ' A folder and a pattern, in the ZIP and in the copy.
+        c.AddFileZIP(sPasta & "origem")
+        c.AddFileZIP(sPasta & "bk/*.BAK")
+        c.AddFileCopy(sPasta & "bk/*.BAK")
         c.FicheiroZIP = sPasta & "z_![D].zip"
         c.SenhaZIP = "zipsenha"
         c.IncPastaZip = False
@@ -54,10 +57,13 @@ Public Class PipelineTests
             Using z = Ionic.Zip.ZipFile.Read(sPasta & "z_" & Now.ToString("yyyyMMdd") & ".zip")
                 z.Password = "zipsenha"
                 Dim m As New MemoryStream
-                z("a.txt").Extract(m)
+                z("origem/a.txt").Extract(m)
                 Assert.Equal("aaa", Text.Encoding.ASCII.GetString(m.ToArray()))
+                Assert.Equal({"Compras.BAK", "origem/", "origem/a.txt", "origem/b.txt"}, z.EntryFileNames.OrderBy(Function(n) n))
             End Using
             Assert.Equal("bbb", File.ReadAllText(sPasta & "destino/b.txt"))
+            Assert.True(File.Exists(sPasta & "destino/Compras.BAK"))
+            Assert.False(File.Exists(sPasta & "destino/nota.txt"))
             Assert.Empty(Directory.GetFiles(sPasta & "lixo"))
             Dim sMail As String = Nothing
             Assert.True(s.Mensagens.TryDequeue(sMail))
@@ -69,7 +75,8 @@ Public Class PipelineTests
         End Using
 
         c.EmailUse = False
-        Assert.Contains("Copia de 0 Ficheiro(s)", Correr(c))
+        ' The differential copy takes only the new backup.
+        Assert.Contains("Copia de 1 Ficheiro(s)", Correr(c))
     End Sub
 
     <Fact>

@@ -119,7 +119,7 @@ Namespace Operacoes
                         m_Counter += +1
                     Else
                         ' file specified includes name supposedly.
-                        Dim sName As String = sSourceDir.Split("\"c)(sSourceDir.Split("\"c).Length - 1)
+                        Dim sName As String = sSourceDir.Split("\"c, "/"c)(sSourceDir.Split("\"c, "/"c).Length - 1)
 
                         For Each sFile In System.IO.Directory.GetFiles(sSourceDir.Substring(0, sSourceDir.Length - (sName.Length + 1)), sName)
                             ReDim Preserve m_ListaFiles(m_Counter)

@@ -121,7 +121,7 @@ Public Class ClsSendRepositorioS3Copia
                 m_listaFiles(m_counter) = auxPath
                 m_counter += 1
             Else
-                Dim elements As String() = auxPath.Split("\"c)
+                Dim elements As String() = auxPath.Split("\"c, "/"c)
                 Dim fileName As String = elements(elements.Length - 1)
                 Dim files As String() = System.IO.Directory.GetFiles(auxPath.Substring(0, auxPath.Length - (fileName.Length + 1)), fileName)
                 For Each f In files

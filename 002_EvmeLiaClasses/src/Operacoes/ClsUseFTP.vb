@@ -61,7 +61,7 @@ Public Class ClsUseFTP
                     m_ListaFiles(m_Counter) = sOrigem
                     m_Counter += 1
                 Else
-                    Dim d = sOrigem.Split("\")
+                    Dim d = sOrigem.Split("\"c, "/"c)
                     Dim s As String = d(d.Length - 1)
                     For Each sFicheiro In Directory.GetFiles(sOrigem.Substring(0, sOrigem.Length - (s.Length + 1)), s)
                         ReDim Preserve m_ListaFiles(m_Counter)

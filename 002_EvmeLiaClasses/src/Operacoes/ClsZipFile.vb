@@ -56,7 +56,7 @@ Public Class ClsZipFile
                         If oSettings.IncPastaZip Then
                             zip.AddDirectory(sItem, sItem)
                         Else
-                            Dim sStr() As String = sItem.Split("\")
+                            Dim sStr() As String = sItem.Split("\"c, "/"c)
                             zip.AddDirectory(sItem, sStr(sStr.Length - 1))
                         End If
                     ElseIf File.Exists(sItem) Then
@@ -66,12 +66,12 @@ Public Class ClsZipFile
                             zip.AddFile(sItem, "")
                         End If
                     Else
-                        Dim sStr() As String = Split(sItem, "\")
+                        Dim sStr() As String = sItem.Split("\"c, "/"c)
                         Dim sFicheiro As String = sStr(sStr.Length - 1)
                         If oSettings.IncPastaZip Then
-                            zip.AddFiles(Directory.GetFiles(sItem.Replace("\" & sFicheiro, ""), sFicheiro))
+                            zip.AddFiles(Directory.GetFiles(sItem.Substring(0, sItem.Length - (sFicheiro.Length + 1)), sFicheiro))
                         Else
-                            zip.AddFiles(Directory.GetFiles(sItem.Replace("\" & sFicheiro, ""), sFicheiro), False, "")
+                            zip.AddFiles(Directory.GetFiles(sItem.Substring(0, sItem.Length - (sFicheiro.Length + 1)), sFicheiro), False, "")
                         End If
                     End If
                 Next i

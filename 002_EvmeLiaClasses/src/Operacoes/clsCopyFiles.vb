@@ -70,7 +70,7 @@ Public Class clsCopyFiles
                 m_Counter += 1
             Else
                 'Pasta possivelmente genérica, tem de separar a string do nome do ficheiro
-                Dim d = sOrigem.Split("\")
+                Dim d = sOrigem.Split("\"c, "/"c)
                 Dim s As String = d(d.Length - 1)
                 'Se tiver ficheiros coloca-se a contar na lista:
                 For Each sFicheiro In Directory.GetFiles(sOrigem.Substring(0, sOrigem.Length - (s.Length + 1)), s)
