@@ -94,10 +94,14 @@ Public Class ConfigTests
         Assert.True(m.CarregarConfiguracao(False, False, sPasta))
         Assert.Equal(1, m.RowCount)
 
+        m.CfgLinha(1).ShedulerDay = "0101000"
         Assert.True(m.AddConfiguracao(0))
         Assert.True(m.AddConfiguracao(0))
         m.CfgLinha(2).Titulo = "Segunda"
         m.CfgLinha(3).Titulo = "Terceira"
+        m.CfgLinha(2).CloudSenha = "SenhaFtp"
+        m.CfgLinha(3).CloudTipo = ClsConfigCopy.enumCloud.s3
+        m.CfgLinha(3).S3Secretkey = "SegredoS3"
         Assert.True(m.GuardarConfiguracao(), m.Mensagem)
         Assert.Equal({"Primeira", "Segunda", "Terceira"}, File.ReadAllLines(sPasta & "Cfg.txt"))
         Assert.True(File.Exists(sPasta & "Copy1.txt"))
@@ -107,6 +111,14 @@ Public Class ConfigTests
         Assert.True(n.CarregarConfiguracao(False, False, sPasta))
         Assert.Equal(3, n.RowCount)
         Assert.Equal("Terceira", n.CfgLinha(3).Titulo)
+        ' An added configuration keeps its source's days and reads its passwords back.
+        Assert.Equal("0101000", n.CfgLinha(2).ShedulerDay)
+        Assert.Equal("SenhaFtp", n.CfgLinha(2).CloudSenha)
+        Assert.Equal("SegredoS3", n.CfgLinha(3).S3Secretkey)
+        ' The passwords are keyed by the machine id: another machine does not read them.
+        Dim o As New ClsMultiCfg("9999")
+        Assert.True(o.CarregarConfiguracao(False, False, sPasta))
+        Assert.NotEqual("SenhaFtp", o.CfgLinha(2).CloudSenha)
 
         Assert.True(n.DelConfiguracao(2))
         Assert.Equal("Terceira", n.CfgLinha(2).Titulo)

@@ -13,10 +13,8 @@ Public Class ExecutionTests
     Private ReadOnly sHist As String = Path.Combine(PastaProgramas(), "HistSS.txt")
 
     Private Shared Function Configuracao(sPasta As String) As ClsConfigCopy
-        ' As the program holds a configuration: loaded first (the load clears the machine id that
-        ' keys the cloud password).
-        Dim c As New ClsConfigCopy("1")
-        c.Iniciar()
+        ' Keyed by this machine's id, as the execution screen reads it.
+        Dim c As New ClsConfigCopy(New EvmeLia.Classes.Base.ClsHaspDisc().GetMachineID().ToString())
         c.Titulo = "Execucao"
         c.Server = ServidorSql() : c.User = SqlLogin : c.Senha = SqlSenha
         c.AddBD("Vendas*")

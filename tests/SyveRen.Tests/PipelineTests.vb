@@ -86,7 +86,16 @@ Public Class PipelineTests
         c.CloudTipo = ClsConfigCopy.enumCloud.Ftp
         c.CloudDestino = "ftp://" & ServidorFtp()(0)
         c.CloudUser = FtpLogin : c.CloudSenha = FtpSenha
-        Dim sMsg As String = Correr(c)
+        ' Added to the configurations, saved and loaded again, as the service reads it.
+        Dim sId As String = New EvmeLia.Classes.Base.ClsHaspDisc().GetMachineID().ToString()
+        Dim m As New ClsMultiCfg(sId)
+        m.CarregarConfiguracao(False, False, sPasta)
+        Assert.True(m.AddConfiguracao(0))
+        m.CfgLinha(2).Clonar(c)
+        Assert.True(m.GuardarConfiguracao(), m.Mensagem)
+        m = New ClsMultiCfg(sId)
+        Assert.True(m.CarregarConfiguracao(False, False, sPasta))
+        Dim sMsg As String = Correr(m.CfgLinha(2))
         Assert.Contains("[USAR FTP]", sMsg)
         Assert.Equal("aaa", File.ReadAllText(ServidorFtp()(1) & "a.txt"))
         c.CloudSenha = "errada"

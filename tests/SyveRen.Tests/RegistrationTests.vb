@@ -8,7 +8,14 @@ Public Class RegistrationTests
     Public Sub IdDaMaquina_NaoZeroEEstavel()
         Dim n1 As Long = New ClsHaspDisc().GetMachineID()
         Assert.NotEqual(0L, n1)
-        Assert.Equal(n1, New ClsHaspDisc().GetMachineID())
+        ' The same from another folder (another file system) as the service and the program share it.
+        Dim sAntes As String = Environment.CurrentDirectory
+        Try
+            Environment.CurrentDirectory = "/dev/shm"
+            Assert.Equal(n1, New ClsHaspDisc().GetMachineID())
+        Finally
+            Environment.CurrentDirectory = sAntes
+        End Try
     End Sub
 
     ''' <summary>

@@ -870,13 +870,13 @@ Public Class ClsConfigCopy
 
         m_numBDsALL = 0
 
-        m_HaspID = ""
         ReDim m_ArrayBDsALL(0)
 
     End Sub
 
     ''' <summary>
-    ''' Iniciar clears m_HaspID, so the id is stored after it runs.
+    ''' The machine id keys the cloud passwords that the configuration saves and loads; Iniciar
+    ''' keeps it.
     ''' </summary>
     Public Sub New(ByVal sHaspID As String)
         Iniciar()
@@ -1761,7 +1761,7 @@ Public Class ClsConfigCopy
 
                 mvarShedulerType = .mvarShedulerType
                 mvarShedulerHora = .mvarShedulerHora
-                mvarShedulerType = .mvarShedulerType
+                mvarShedulerDay = .mvarShedulerDay
                 mvarShedulerUse = .mvarShedulerUse
 
                 mvarEmailUse = .mvarEmailUse
