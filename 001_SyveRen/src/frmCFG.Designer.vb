@@ -219,7 +219,7 @@ Partial Class frmCFG
         '
         'panCOPY
         '
-        Me.panCOPY.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.panCOPY.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.panCOPY.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.panCOPY.Controls.Add(Me.chkCpyDiff)
         Me.panCOPY.Controls.Add(Me.btPasta)
@@ -379,7 +379,7 @@ Partial Class frmCFG
         '
         'panZIP
         '
-        Me.panZIP.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.panZIP.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.panZIP.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.panZIP.Controls.Add(Me.chkIncPastaZip)
         Me.panZIP.Controls.Add(Me.lblStop)
@@ -733,6 +733,7 @@ Partial Class frmCFG
         'Panel2
         '
         Me.Panel2.Controls.Add(Me.panBDS)
+        Me.Panel2.AutoScroll = True
         Me.Panel2.Dock = System.Windows.Forms.DockStyle.Fill
         Me.HelpProvider1.SetHelpKeyword(Me.Panel2, "1006")
         Me.HelpProvider1.SetHelpNavigator(Me.Panel2, System.Windows.Forms.HelpNavigator.TopicId)
@@ -1171,7 +1172,7 @@ Partial Class frmCFG
         '
         'panFTP
         '
-        Me.panFTP.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.panFTP.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.panFTP.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.panFTP.Controls.Add(Me.pan_delS3)
         Me.panFTP.Controls.Add(Me.pan_S3)
@@ -1967,7 +1968,7 @@ Partial Class frmCFG
         '
         'panSHE
         '
-        Me.panSHE.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.panSHE.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.panSHE.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.panSHE.Controls.Add(Me.ecrNumPorta)
         Me.panSHE.Controls.Add(Me.Label31)

@@ -114,6 +114,8 @@ Public Class frmSelBD
                     ListBDS.Items.Add(sBD, False)
                 End If
             Loop
+            ' Mono does not redraw the tick of the last item added checked.
+            ListBDS.Invalidate()
 
             OK_Button.Enabled = True
             Clear_Button.Enabled = True
