@@ -115,20 +115,27 @@ Public Class PipelineTests
         Dim sMsg As String = Correr(c)
         Assert.Contains("Total de Ficheiros AZURE = 2", sMsg)
         Assert.Equal("bbb", File.ReadAllText(ServidorAzure()(1) & "conta/partilha/backups/b.txt"))
+        ' An entry whose folder is missing ends the send as an error.
+        c.AddFileFTP(sPasta & "falta/*.txt")
+        Dim passos As New List(Of String)
+        sMsg = Correr(c, passos)
+        Assert.Contains("ERRO(-4)", sMsg)
+        Assert.Contains(passos, Function(p) p.StartsWith("[ENVIAR AZURE] ERRO"))
     End Sub
 
     ''' <summary>
-    ''' Points the configuration at moto_server's bucket sBalde, folder sPasta, cleaning after one day;
-    ''' the bucket holds "velho.txt" in that folder, stored 3 days ago.
+    ''' Points the configuration at moto_server's bucket sBalde, folder sPasta (ending in "/"), and
+    ''' a region, which the endpoint overrides; it cleans after one day. The bucket holds
+    ''' "velho.txt" in that folder, stored 3 days ago.
     ''' </summary>
     Private Shared Function BaldeComObjetoVelho(c As ClsConfigCopy, sBalde As String, sPasta As String) As Amazon.S3.AmazonS3Client
         c.S3EndPoint = "http://" & ServidorS3()
         c.S3AccessKey = "teste" : c.S3Secretkey = "teste"
-        c.S3Bucket = sBalde : c.S3Pasta = sPasta : c.S3Deldays = 1
+        c.S3Bucket = sBalde : c.S3Pasta = sPasta : c.S3Deldays = 1 : c.S3Region = "eu-west-1"
         Dim s3 As New Amazon.S3.AmazonS3Client(c.S3AccessKey, c.S3Secretkey, New Amazon.S3.AmazonS3Config With {.ServiceURL = c.S3EndPoint, .ForcePathStyle = True})
         s3.PutBucket(c.S3Bucket)
         File.WriteAllText(RelogioS3, "-3d")
-        s3.PutObject(New Amazon.S3.Model.PutObjectRequest With {.BucketName = c.S3Bucket, .Key = c.S3Pasta & "/velho.txt", .ContentBody = "velho"})
+        s3.PutObject(New Amazon.S3.Model.PutObjectRequest With {.BucketName = c.S3Bucket, .Key = c.S3Pasta & "velho.txt", .ContentBody = "velho"})
         File.WriteAllText(RelogioS3, "+0")
         Return s3
     End Function
@@ -138,14 +145,15 @@ Public Class PipelineTests
         Dim sPasta As String = NovaPasta()
         Dim c = Copias(sPasta)
         c.CloudTipo = ClsConfigCopy.enumCloud.s3
-        Using s3 = BaldeComObjetoVelho(c, "balde", "copias")
+        Using s3 = BaldeComObjetoVelho(c, "balde", "copias/")
+            ' One byte more, listed after a.txt and b.txt: on the second page, as velho.txt is.
+            s3.PutObject(New Amazon.S3.Model.PutObjectRequest With {.BucketName = "balde", .Key = "copias/n.txt", .ContentBody = "n"})
             Dim sMsg As String = Correr(c)
             Assert.Contains("[FIM ENVIAR S3]", sMsg)
-            Dim chaves = s3.ListObjects("balde").S3Objects.Select(Function(o) o.Key).ToList()
-            Assert.Contains("copias/a.txt", chaves)
-            Assert.DoesNotContain("copias/velho.txt", chaves)
+            Assert.Equal(3L, s3.GetObjectMetadata("balde", "copias/a.txt").ContentLength)
+            Assert.Throws(Of Amazon.S3.AmazonS3Exception)(Function() s3.GetObjectMetadata("balde", "copias/velho.txt"))
             Assert.Contains("Nº de ficheiros removidos :1", sMsg)
-            Assert.Contains("Espaço em uso S3 :6 bytes", sMsg)
+            Assert.Contains("Espaço em uso S3 :7 bytes", sMsg)
         End Using
     End Sub
 
@@ -153,7 +161,7 @@ Public Class PipelineTests
     Public Sub RepositorioS3Copia_EnviaELimpa()
         Dim sPasta As String = NovaPasta()
         Dim c = Copias(sPasta)
-        Using s3 = BaldeComObjetoVelho(c, "balde2", "copia")
+        Using s3 = BaldeComObjetoVelho(c, "balde2", "copia/")
             Dim o As New ClsSendRepositorioS3Copia(c)
             Dim fim As New Threading.ManualResetEvent(False)
             AddHandler o.OnStop, Sub(bErro, sMsg) fim.Set()
@@ -163,9 +171,8 @@ Public Class PipelineTests
             fim.Reset()
             o.DoCleanFilesS3()
             Assert.True(fim.WaitOne(30000))
-            Dim chaves = s3.ListObjects("balde2").S3Objects.Select(Function(x) x.Key).ToList()
-            Assert.Contains("copia/a.txt", chaves)
-            Assert.DoesNotContain("copia/velho.txt", chaves)
+            Assert.Equal(3L, s3.GetObjectMetadata("balde2", "copia/a.txt").ContentLength)
+            Assert.Throws(Of Amazon.S3.AmazonS3Exception)(Function() s3.GetObjectMetadata("balde2", "copia/velho.txt"))
         End Using
     End Sub
 
@@ -182,6 +189,16 @@ Public Class PipelineTests
         Assert.Contains("Não havia ficheiros para copiar...", sMsg)
         Assert.DoesNotContain("[USAR FTP]", sMsg)
         Assert.Contains("Falha ao tentar enviar email: ", sMsg)
+
+        ' A copy entry whose folder is missing: the copy fails with the reason, uploads are skipped.
+        File.WriteAllText(sPasta & "origem/a.txt", "aaa")
+        c.AddFileCopy(sPasta & "falta/*.txt")
+        c.EmailUse = False
+        Dim passos As New List(Of String)
+        sMsg = Correr(c, passos)
+        Assert.Contains("Falha ao obter a lista de ficheiros [" & sPasta & "falta/*.txt]", sMsg)
+        Assert.Contains(passos, Function(p) p.StartsWith("[COPIAR FICHEIROS] ERRO"))
+        Assert.DoesNotContain("[USAR FTP]", sMsg)
     End Sub
 
     <Fact>

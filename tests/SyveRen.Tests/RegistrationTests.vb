@@ -6,8 +6,11 @@ Public Class RegistrationTests
 
     <Fact>
     Public Sub IdDaMaquina_NaoZeroEEstavel()
-        Dim n1 As Long = New ClsHaspDisc().GetMachineID()
+        Dim h As New ClsHaspDisc()
+        Dim n1 As Long = h.GetMachineID()
         Assert.NotEqual(0L, n1)
+        ' This machine has no WMI: the reason is kept as text.
+        Assert.StartsWith("GetNumber:", h.Mensagem)
         ' The same from another folder (another file system) as the service and the program share it.
         Dim sAntes As String = Environment.CurrentDirectory
         Try

@@ -15,10 +15,11 @@ Module Servidores
     Private ReadOnly m_Ftp As New Lazy(Of String())(Function() Arrancar("/usr/bin/python3", "-m pyftpdlib -i 127.0.0.1 -p {0} -u " & FtpLogin & " -P " & FtpSenha & " -w -d {1}"))
     Private ReadOnly m_Azure As New Lazy(Of String())(Function() Arrancar("mono", Path.Combine(PastaProgramas(), "AzureFiles.exe") & " {0} {1}"))
     ' moto_server runs under libfaketime, whose offset the file RelogioS3 names sets, so that a
-    ' test can store an object dated in the past.
+    ' test can store an object dated in the past. Its listings come in pages of two keys, so that
+    ' a few objects take more than one page.
     Public ReadOnly RelogioS3 As String = Path.GetTempFileName()
     Private ReadOnly m_S3 As New Lazy(Of String())(Function() Arrancar("moto_server", "-H 127.0.0.1 -p {0}",
-        New Dictionary(Of String, String) From {{"LD_PRELOAD", LibFaketime()},
+        New Dictionary(Of String, String) From {{"LD_PRELOAD", LibFaketime()}, {"MOTO_S3_DEFAULT_MAX_KEYS", "2"},
                                                 {"FAKETIME_TIMESTAMP_FILE", RelogioS3}, {"FAKETIME_NO_CACHE", "1"}}))
 
     ''' <summary>The FTP server (pyftpdlib): its address and the folder it writes to.</summary>

@@ -22,12 +22,12 @@ Namespace Base
             End Set
         End Property
 
-        Public ReadOnly Property Mensagem As Integer
+        Public ReadOnly Property Mensagem As String
             Get
                 Return mvarMensagem
             End Get
         End Property
-        Public ReadOnly Property SerialNumber As Integer
+        Public ReadOnly Property SerialNumber As String
             Get
                 Return mvarNS
             End Get

@@ -1470,6 +1470,7 @@ Public Class ClsConfigCopy
             bRet = False
             Erro = True
             Mensagem = "Ler configuração:" & ex.Message
+            If Fin IsNot Nothing Then Fin.Close()
         End Try
 
         LoadConfiguracao = bRet
@@ -2051,6 +2052,9 @@ Public Class ClsConfigCopy
         Catch ex As Exception
             bRet = False
             Mensagem = "Erro Lista BDS: " & ex.Message
+        Finally
+            ' Closing the connection also closes a reader left open by an error.
+            sConn.Close()
         End Try
 
         Return bRet

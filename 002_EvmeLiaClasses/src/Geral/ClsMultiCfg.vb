@@ -109,6 +109,7 @@ Namespace Geral
                 ' After an exception, m_nCfg keeps the count reached so far.
                 bRet = False
                 m_Mensagem = "carregar configuração: " & ex.Message
+                If fs IsNot Nothing Then fs.Close()
             End Try
             Return bRet
         End Function
@@ -130,17 +131,20 @@ Namespace Geral
                 sPastaCfg = m_PastaCfg & "Cfg.txt"
                 fich = New StreamWriter(sPastaCfg, False, System.Text.Encoding.Unicode)
                 ' Stops at the first configuration that fails to save, so the titles written
-                ' before it remain in Cfg.txt.
-                For i = 0 To m_nCfg - 1
-                    fich.WriteLine(m_Lista(i).Titulo)
-                    sPastaCfg = m_PastaCfg & "\Copy" & IIf(i = 0, "", i.ToString) & ".txt"
-                    bRet = m_Lista(i).GravarConfiguracao(sPastaCfg)
-                    If Not bRet Then
-                        m_Mensagem = m_Lista(i).Mensagem
-                        Exit For
-                    End If
-                Next i
-                fich.Close()
+                ' before it remain in Cfg.txt. Cfg.txt is closed even when a save throws.
+                Try
+                    For i = 0 To m_nCfg - 1
+                        fich.WriteLine(m_Lista(i).Titulo)
+                        sPastaCfg = m_PastaCfg & "\Copy" & IIf(i = 0, "", i.ToString) & ".txt"
+                        bRet = m_Lista(i).GravarConfiguracao(sPastaCfg)
+                        If Not bRet Then
+                            m_Mensagem = m_Lista(i).Mensagem
+                            Exit For
+                        End If
+                    Next i
+                Finally
+                    fich.Close()
+                End Try
             End If
             Return bRet
         End Function

@@ -343,7 +343,7 @@ Public Class clsMail
                         B = True
                         With SmtpMail
 
-                            .Credentials = New Net.NetworkCredential(m_SMTP_User, SMTP_Senha)
+                            If m_SMTP_Validar Then .Credentials = New Net.NetworkCredential(m_SMTP_User, SMTP_Senha)
 
                             .DeliveryMethod = Net.Mail.SmtpDeliveryMethod.Network
 
@@ -361,6 +361,9 @@ Public Class clsMail
                         B = False
                     End Try
                 End If
+                ' The message, with its attached files, and the connection are released.
+                msg.Dispose()
+                SmtpMail.Dispose()
 
             Catch ex As Net.Mail.SmtpFailedRecipientsException
                 m_Mensagem = "ERRO nos Receptores:" + ex.Message

@@ -15,6 +15,8 @@ Private m_Counter As Integer
     Private oSettings As ClsConfigCopy
 Private m_ObjAzure As ClsSendAzure
     Private m_ObjS3 As ClsSendRepositorioS3
+    ' The error of the S3 stages so far, carried from each stage to the handler of the next.
+    Private m_bErroS3 As Boolean
     Private m_NumBackupsEfetuados As Integer
     Private m_NumFicheirosNoZip As Integer
     Private m_NumFicheirosNoCpy As Integer
@@ -60,8 +62,9 @@ Private m_ObjAzure As ClsSendAzure
 
 
     ''' <summary>
-    ''' Each step has its own Try. An exception in a step raises OnStop(True, True) but the run
-    ''' still moves on to the next step, so listeners can receive OnStop more than once per run.
+    ''' Each step has its own Try. An exception in a step counts as that step's error and raises
+    ''' OnStop(True, True), but the run still moves on to the next step, so listeners can receive
+    ''' OnStop more than once per run.
     ''' </summary>
     Public Sub Executa()
         Dim bErro As Boolean = False
@@ -104,6 +107,7 @@ Private m_ObjAzure As ClsSendAzure
                     m_MsgGlobal = m_MsgGlobal & IIf(m_MsgGlobal.Length > 0, vbCrLf, "") & sName & vbCrLf & sMensagem
                 End If
             Catch ex As Exception
+                bErro = True
                 RaiseEvent OnExecuta(sStep & " / " & sName & "(ERRO)", ex.Message, True, True)
                 RaiseEvent OnStop(True, True, ex.Message)
             End Try
@@ -121,6 +125,7 @@ Private m_ObjAzure As ClsSendAzure
                     m_MsgGlobal = m_MsgGlobal & IIf(m_MsgGlobal.Length > 0, vbCrLf, "") & sName & vbCrLf & sMensagem
                 End If
             Catch ex As Exception
+                bErro = True
                 ' The HResult prefix gives "-2147024894_message" style text.
                 RaiseEvent OnExecuta(sStep & " / " & sName & "(ERRO)", ex.HResult.ToString & "_" & ex.Message, True, True)
                 RaiseEvent OnStop(True, True, ex.Message)
@@ -139,6 +144,7 @@ Private m_ObjAzure As ClsSendAzure
                     m_MsgGlobal = m_MsgGlobal & IIf(m_MsgGlobal.Length > 0, vbCrLf, "") & sName & vbCrLf & sMensagem
                 End If
             Catch ex As Exception
+                bErro = True
                 RaiseEvent OnExecuta(sStep & " / " & sName & "(ERRO)", ex.HResult.ToString & "_" & ex.Message, True, True)
                 RaiseEvent OnStop(True, True, ex.Message)
             End Try
@@ -223,6 +229,7 @@ Private m_ObjAzure As ClsSendAzure
 #Region "REP S3"
     Private Sub DoEnvioRepS3Stop(ByVal bErro As Boolean)
         Dim sName As String
+        m_bErroS3 = bErro
 
         ' A new instance is created for each S3 stage. Each handler reads m_ObjS3 before starting
         ' the next stage, because that stage replaces the field.
@@ -238,6 +245,7 @@ Private m_ObjAzure As ClsSendAzure
         Dim bGrave As Boolean
         Dim sName As String
         Dim sMensagem As String
+        bErro = bErro Or m_bErroS3
 
         bGrave = False
         sName = ""
@@ -270,6 +278,7 @@ Private m_ObjAzure As ClsSendAzure
 
     Private Sub DoCalcularSizeS3(ByVal bErro As Boolean)
         Dim sName As String
+        m_bErroS3 = bErro
 
         m_ObjS3 = New ClsSendRepositorioS3(oSettings)
         AddHandler m_ObjS3.OnGetFolderSizeStop, AddressOf OnStopCalcSizeS3
@@ -283,6 +292,7 @@ Private m_ObjAzure As ClsSendAzure
         Dim bGrave As Boolean
         Dim sName As String
         Dim sMensagem As String
+        bErro = bErro Or m_bErroS3
 
         bGrave = False
         sName = ""
@@ -302,6 +312,7 @@ Private m_ObjAzure As ClsSendAzure
 
     Private Sub DoCleanRepS3Stop(ByVal bErro As Boolean)
         Dim sName As String
+        m_bErroS3 = bErro
 
         m_ObjS3 = New ClsSendRepositorioS3(oSettings)
         AddHandler m_ObjS3.OnDeleteStop, AddressOf OnStopCleanRepS3
@@ -315,6 +326,7 @@ Private m_ObjAzure As ClsSendAzure
         Dim bGrave As Boolean
         Dim sName As String
         Dim sMensagem As String
+        bErro = bErro Or m_bErroS3
 
         bGrave = False
         sName = ""

@@ -99,37 +99,48 @@ Namespace Operacoes
             ReDim m_ListaFiles(0)
             m_Counter = m_ListaFiles.GetUpperBound(0)
 
-            For i As Integer = 1 To oSettings.NumFilesCloud
-                sSourceDir = Rotinas.UtilityFunctions.SubstituirVarBakups(oSettings.FilesCloud(i))
+            ' An entry that cannot be listed (its folder is missing, or it has no folder) ends the
+            ' send as an error (-4), with no upload.
+            Try
+                For i As Integer = 1 To oSettings.NumFilesCloud
+                    sSourceDir = Rotinas.UtilityFunctions.SubstituirVarBakups(oSettings.FilesCloud(i))
 
-                If System.IO.Directory.Exists(sSourceDir) And System.IO.File.Exists(sSourceDir) = False Then
+                    If System.IO.Directory.Exists(sSourceDir) And System.IO.File.Exists(sSourceDir) = False Then
 
-                    ' Takes only the files directly in the folder; subfolders are not searched.
-                    For Each sFile In System.IO.Directory.GetFiles(sSourceDir)
-                        ReDim Preserve m_ListaFiles(m_Counter)
-                        m_ListaFiles(m_Counter) = sFile
-                        m_Counter += +1
-                    Next
-
-                Else
-
-                    If System.IO.Directory.Exists(sSourceDir) = False And System.IO.File.Exists(sSourceDir) = True Then
-                        ReDim Preserve m_ListaFiles(m_Counter)
-                        m_ListaFiles(m_Counter) = sSourceDir
-                        m_Counter += +1
-                    Else
-                        ' file specified includes name supposedly.
-                        Dim sName As String = sSourceDir.Split("\"c, "/"c)(sSourceDir.Split("\"c, "/"c).Length - 1)
-
-                        For Each sFile In System.IO.Directory.GetFiles(sSourceDir.Substring(0, sSourceDir.Length - (sName.Length + 1)), sName)
+                        ' Takes only the files directly in the folder; subfolders are not searched.
+                        For Each sFile In System.IO.Directory.GetFiles(sSourceDir)
                             ReDim Preserve m_ListaFiles(m_Counter)
                             m_ListaFiles(m_Counter) = sFile
                             m_Counter += +1
                         Next
-                    End If
 
-                End If
-            Next
+                    Else
+
+                        If System.IO.Directory.Exists(sSourceDir) = False And System.IO.File.Exists(sSourceDir) = True Then
+                            ReDim Preserve m_ListaFiles(m_Counter)
+                            m_ListaFiles(m_Counter) = sSourceDir
+                            m_Counter += +1
+                        Else
+                            ' file specified includes name supposedly.
+                            Dim sName As String = sSourceDir.Split("\"c, "/"c)(sSourceDir.Split("\"c, "/"c).Length - 1)
+
+                            For Each sFile In System.IO.Directory.GetFiles(sSourceDir.Substring(0, sSourceDir.Length - (sName.Length + 1)), sName)
+                                ReDim Preserve m_ListaFiles(m_Counter)
+                                m_ListaFiles(m_Counter) = sFile
+                                m_Counter += +1
+                            Next
+                        End If
+                    End If
+                Next
+            Catch ex As Exception
+                DoSendAzure = False
+                m_MsgTask = ex.Message
+                m_ErroTask = -4
+                m_Mensagem = m_Mensagem & " ERRO(" & m_ErroTask & ") - " & m_MsgTask
+                RaiseEvent OnStop(True, m_Mensagem)
+                Exit Function
+            End Try
+
 
             RaiseEvent OnSendFilesNumber(m_Counter)
 

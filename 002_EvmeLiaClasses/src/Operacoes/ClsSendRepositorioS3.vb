@@ -307,7 +307,8 @@ Namespace Operacoes
                 Dim config = New AmazonS3Config() With {.ServiceURL = oSettings.S3EndPoint}
 
 
-                If Not String.IsNullOrEmpty(oSettings.S3Region) Then
+                ' A region would replace the endpoint: it is used only when no endpoint is set.
+                If Not String.IsNullOrEmpty(oSettings.S3Region) AndAlso String.IsNullOrEmpty(oSettings.S3EndPoint) Then
                     config.RegionEndpoint = Global.Amazon.RegionEndpoint.GetBySystemName(oSettings.S3Region)
                 End If
 
@@ -316,8 +317,14 @@ Namespace Operacoes
                     Dim request = New ListObjectsV2Request With {.BucketName = oSettings.S3Bucket}
                     request.Prefix = prefix
                     Dim response = Await client.ListObjectsV2Async(request)
+                    ' The following pages are added to the first, so every object is summed.
+                    Dim oPagina As ListObjectsV2Response = response
+                    Do While oPagina.IsTruncated
+                        request.ContinuationToken = oPagina.NextContinuationToken
+                        oPagina = Await client.ListObjectsV2Async(request)
+                        response.S3Objects.AddRange(oPagina.S3Objects)
+                    Loop
 
-                    ' Only the objects in this one listing response are summed.
                     For Each obj In response.S3Objects
                         totalBytes += obj.Size
                     Next
@@ -359,7 +366,8 @@ Namespace Operacoes
             Try
                 Dim credentials As New BasicAWSCredentials(oSettings.S3AccessKey, oSettings.S3Secretkey)
                 Dim s3Config As New AmazonS3Config With {.ServiceURL = oSettings.S3EndPoint}
-                If oSettings.S3Region.Length > 0 Then s3Config.RegionEndpoint = RegionEndpoint.GetBySystemName(oSettings.S3Region)
+                ' A region would replace the endpoint: it is used only when no endpoint is set.
+                If oSettings.S3Region.Length > 0 And oSettings.S3EndPoint.Length = 0 Then s3Config.RegionEndpoint = RegionEndpoint.GetBySystemName(oSettings.S3Region)
 
                 Dim s3Client As New AmazonS3Client(credentials, s3Config)
 
@@ -430,6 +438,7 @@ Namespace Operacoes
                     End If
 
                 Next
+                transferUtility.Dispose() : s3Client.Dispose()
 
                 If Not m_bInfoReduzida Then m_Mensagem &= vbCrLf & "---------------------"
 
@@ -466,7 +475,8 @@ Namespace Operacoes
             Try
                 Dim credentials = New BasicAWSCredentials(oSettings.S3AccessKey, oSettings.S3Secretkey)
                 Dim s3Config = New AmazonS3Config With {.ServiceURL = oSettings.S3EndPoint}
-                If oSettings.S3Region.Length > 0 Then s3Config.RegionEndpoint = RegionEndpoint.GetBySystemName(oSettings.S3Region)
+                ' A region would replace the endpoint: it is used only when no endpoint is set.
+                If oSettings.S3Region.Length > 0 And oSettings.S3EndPoint.Length = 0 Then s3Config.RegionEndpoint = RegionEndpoint.GetBySystemName(oSettings.S3Region)
 
                 Dim oClient As New AmazonS3Client(credentials, s3Config)
                 Dim s3Client = New AmazonS3Client(credentials, s3Config)
@@ -476,9 +486,16 @@ Namespace Operacoes
                 ' The listing is limited to the folder only when S3Pasta is not empty. Otherwise
                 ' the whole bucket is examined.
                 If oSettings.S3Pasta.Length > 0 Then
-                    listRequest.Prefix = oSettings.S3Pasta & "/"
+                    listRequest.Prefix = NormalizePrefix(oSettings.S3Pasta)
                 End If
                 Dim listResponse As ListObjectsV2Response = Await s3Client.ListObjectsV2Async(listRequest)
+                ' The following pages are added to the first, so every object is examined.
+                Dim oPagina As ListObjectsV2Response = listResponse
+                Do While oPagina.IsTruncated
+                    listRequest.ContinuationToken = oPagina.NextContinuationToken
+                    oPagina = Await s3Client.ListObjectsV2Async(listRequest)
+                    listResponse.S3Objects.AddRange(oPagina.S3Objects)
+                Loop
 
                 Dim oResl As Boolean
                 ' Failures while reporting the count are ignored, so the cleanup still runs.
@@ -507,6 +524,7 @@ Namespace Operacoes
                         nCont += 1
                     End If
                 Next
+                oClient.Dispose() : s3Client.Dispose()
 
                 RaiseEvent OnInformation("Nº de ficheiros removidos :" & nCont.ToString)
                 m_Mensagem &= vbCrLf & "   Nº de ficheiros removidos :" & nCont.ToString & vbCrLf & "Fim da limpeza do repositório"

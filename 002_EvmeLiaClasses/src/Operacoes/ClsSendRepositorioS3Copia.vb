@@ -102,35 +102,44 @@ Public Class ClsSendRepositorioS3Copia
         ReDim m_listaFiles(0)
         m_counter = m_listaFiles.GetUpperBound(0)
         ' FilesCloud is read from index 1 up to NumFilesCloud.
-        For i = 1 To oSettings.NumFilesCloud 'Enumerar todos os ficheiros por extensão
-            auxPath = UtilityFunctions.SubstituirVarBakups(oSettings.FilesCloud(i))
+        Try
+            For i = 1 To oSettings.NumFilesCloud 'Enumerar todos os ficheiros por extensão
+                auxPath = UtilityFunctions.SubstituirVarBakups(oSettings.FilesCloud(i))
 
-            ' A folder gives only its top-level files. A file gives itself. Anything else is split
-            ' into a parent folder and a pattern, for example "C:\Bak\*.bak" becomes
-            ' GetFiles("C:\Bak", "*.bak"). If that parent folder does not exist, the exception
-            ' propagates out of DoSendFilesS3.
-            If System.IO.Directory.Exists(auxPath) And System.IO.File.Exists(auxPath) = False Then
-                Dim files As String() = System.IO.Directory.GetFiles(auxPath)
-                For Each f In files
+                ' A folder gives only its top-level files. A file gives itself. Anything else is
+                ' split into a parent folder and a pattern, for example "C:\Bak\*.bak" becomes
+                ' GetFiles("C:\Bak", "*.bak"). If that parent folder does not exist, the send ends
+                ' as an error (-4), with no upload.
+
+                If System.IO.Directory.Exists(auxPath) And System.IO.File.Exists(auxPath) = False Then
+                    Dim files As String() = System.IO.Directory.GetFiles(auxPath)
+                    For Each f In files
+                        ReDim Preserve m_listaFiles(m_counter)
+                        m_listaFiles(m_counter) = f
+                        m_counter += 1
+                    Next
+                ElseIf System.IO.Directory.Exists(auxPath) = False And System.IO.File.Exists(auxPath) Then
                     ReDim Preserve m_listaFiles(m_counter)
-                    m_listaFiles(m_counter) = f
+                    m_listaFiles(m_counter) = auxPath
                     m_counter += 1
-                Next
-            ElseIf System.IO.Directory.Exists(auxPath) = False And System.IO.File.Exists(auxPath) Then
-                ReDim Preserve m_listaFiles(m_counter)
-                m_listaFiles(m_counter) = auxPath
-                m_counter += 1
-            Else
-                Dim elements As String() = auxPath.Split("\"c, "/"c)
-                Dim fileName As String = elements(elements.Length - 1)
-                Dim files As String() = System.IO.Directory.GetFiles(auxPath.Substring(0, auxPath.Length - (fileName.Length + 1)), fileName)
-                For Each f In files
-                    ReDim Preserve m_listaFiles(m_counter)
-                    m_listaFiles(m_counter) = f
-                    m_counter += 1
-                Next
-            End If
-        Next
+                Else
+                    Dim elements As String() = auxPath.Split("\"c, "/"c)
+                    Dim fileName As String = elements(elements.Length - 1)
+                    Dim files As String() = System.IO.Directory.GetFiles(auxPath.Substring(0, auxPath.Length - (fileName.Length + 1)), fileName)
+                    For Each f In files
+                        ReDim Preserve m_listaFiles(m_counter)
+                        m_listaFiles(m_counter) = f
+                        m_counter += 1
+                    Next
+                End If
+            Next
+        Catch ex As Exception
+            m_MsgTask = ex.Message
+            m_ErroTask = -4
+            m_Mensagem = m_Mensagem & " ERRO(" & m_ErroTask & ") - " & m_MsgTask
+            RaiseEvent OnStop(True, m_Mensagem)
+            Return False
+        End Try
         RaiseEvent OnSendFilesNumber(m_counter)
         ' When no path matched, nothing is uploaded and the method returns False.
         If m_counter = 0 Then
@@ -241,7 +250,8 @@ Public Class ClsSendRepositorioS3Copia
             Dim cfg = New AmazonS3Config With {
                 .ServiceURL = oSettings.S3EndPoint
             }
-            If oSettings.S3Region.Length > 0 Then
+            ' A region would replace the endpoint: it is used only when no endpoint is set.
+            If oSettings.S3Region.Length > 0 And oSettings.S3EndPoint.Length = 0 Then
                 cfg.RegionEndpoint = RegionEndpoint.GetBySystemName(oSettings.S3Region)
             End If
             Dim s3Client As New AmazonS3Client(creds, cfg)
@@ -305,6 +315,7 @@ Public Class ClsSendRepositorioS3Copia
                     m_Mensagem = m_Mensagem & " ERRO(" & m_ErroTask & ") - " & m_MsgTask
                 End If
             Next
+            transferUtility.Dispose() : s3Client.Dispose()
 
             If m_bInfoReduzida = False Then
                 m_Mensagem = m_Mensagem & vbNewLine & "---------------------"
@@ -343,7 +354,8 @@ Public Class ClsSendRepositorioS3Copia
             Dim cfg = New AmazonS3Config With {
                 .ServiceURL = oSettings.S3EndPoint
             }
-            If oSettings.S3Region.Length > 0 Then
+            ' A region would replace the endpoint: it is used only when no endpoint is set.
+            If oSettings.S3Region.Length > 0 And oSettings.S3EndPoint.Length = 0 Then
                 cfg.RegionEndpoint = RegionEndpoint.GetBySystemName(oSettings.S3Region)
             End If
             Dim s3ClientTest As New AmazonS3Client(creds, cfg)
@@ -354,11 +366,17 @@ Public Class ClsSendRepositorioS3Copia
                 .BucketName = oSettings.S3Bucket
             }
             If oSettings.S3Pasta.Length > 0 Then
-                listRequest.Prefix = oSettings.S3Pasta & "/"
+                listRequest.Prefix = NormalizePrefix(oSettings.S3Pasta)
             End If
-            ' One ListObjectsV2 call returns at most one page of up to 1000 keys, and only those
-            ' keys are examined.
+            ' One ListObjectsV2 call returns at most one page of up to 1000 keys: the following
+            ' pages are added to the first, so every key is examined.
             Dim listFiles = Await s3Client.ListObjectsV2Async(listRequest)
+            Dim oPagina As ListObjectsV2Response = listFiles
+            Do While oPagina.IsTruncated
+                listRequest.ContinuationToken = oPagina.NextContinuationToken
+                oPagina = Await s3Client.ListObjectsV2Async(listRequest)
+                listFiles.S3Objects.AddRange(oPagina.S3Objects)
+            Loop
 
             RaiseEvent OnDeleteFilesNumber(listFiles.S3Objects.Count)
             If m_bInfoReduzida = False Then
@@ -386,6 +404,7 @@ Public Class ClsSendRepositorioS3Copia
                     End With
                 End If
             Next
+            s3ClientTest.Dispose() : s3Client.Dispose()
             RaiseEvent OnInformation("Nº de ficheiros removidos :" & nCont.ToString)
             m_Mensagem = m_Mensagem & vbNewLine & "   Nº de ficheiros removidos :" & nCont.ToString & vbNewLine & "Fim da limpeza do repositório"
             ' The full summary stays in Mensagem, while the event carries only a short text.

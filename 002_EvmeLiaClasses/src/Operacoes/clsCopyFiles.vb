@@ -51,36 +51,44 @@ Public Class clsCopyFiles
         ' number of files collected.
         m_Counter = m_ListaFiles.GetUpperBound(0)
 
-        For i = 1 To oSettings.NumFilesCopy
-            sOrigem = UtilityFunctions.SubstituirVarBakups(oSettings.FilesCopy(i))
+        ' An entry that cannot be listed (its folder is missing, or it has no folder) ends the copy
+        ' with the reason in Mensagem.
+        Try
+            For i = 1 To oSettings.NumFilesCopy
+                sOrigem = UtilityFunctions.SubstituirVarBakups(oSettings.FilesCopy(i))
 
-            If Directory.Exists(sOrigem) And File.Exists(sOrigem) = False Then
-                'É uma pasta 
+                If Directory.Exists(sOrigem) And File.Exists(sOrigem) = False Then
+                    'É uma pasta 
 
-                'Se tiver ficheiros coloca-se a contar na lista:
-                For Each sFicheiro In Directory.GetFiles(sOrigem)
+                    'Se tiver ficheiros coloca-se a contar na lista:
+                    For Each sFicheiro In Directory.GetFiles(sOrigem)
+                        ReDim Preserve m_ListaFiles(m_Counter)
+                        m_ListaFiles(m_Counter) = sFicheiro
+                        m_Counter += 1
+                    Next sFicheiro
+                ElseIf Directory.Exists(sOrigem) = False And File.Exists(sOrigem) Then
+                    'É um ficheiro:
                     ReDim Preserve m_ListaFiles(m_Counter)
-                    m_ListaFiles(m_Counter) = sFicheiro
+                    m_ListaFiles(m_Counter) = sOrigem
                     m_Counter += 1
-                Next sFicheiro
-            ElseIf Directory.Exists(sOrigem) = False And File.Exists(sOrigem) Then
-                'É um ficheiro:
-                ReDim Preserve m_ListaFiles(m_Counter)
-                m_ListaFiles(m_Counter) = sOrigem
-                m_Counter += 1
-            Else
-                'Pasta possivelmente genérica, tem de separar a string do nome do ficheiro
-                Dim d = sOrigem.Split("\"c, "/"c)
-                Dim s As String = d(d.Length - 1)
-                'Se tiver ficheiros coloca-se a contar na lista:
-                For Each sFicheiro In Directory.GetFiles(sOrigem.Substring(0, sOrigem.Length - (s.Length + 1)), s)
-                    ReDim Preserve m_ListaFiles(m_Counter)
-                    m_ListaFiles(m_Counter) = sFicheiro
-                    m_Counter += 1
-                Next sFicheiro
+                Else
+                    'Pasta possivelmente genérica, tem de separar a string do nome do ficheiro
+                    Dim d = sOrigem.Split("\"c, "/"c)
+                    Dim s As String = d(d.Length - 1)
+                    'Se tiver ficheiros coloca-se a contar na lista:
+                    For Each sFicheiro In Directory.GetFiles(sOrigem.Substring(0, sOrigem.Length - (s.Length + 1)), s)
+                        ReDim Preserve m_ListaFiles(m_Counter)
+                        m_ListaFiles(m_Counter) = sFicheiro
+                        m_Counter += 1
+                    Next sFicheiro
 
-            End If
-        Next i
+                End If
+            Next i
+        Catch ex As Exception
+            m_Mensagem = m_Mensagem & vbCrLf & "   Falha ao obter a lista de ficheiros [" & sOrigem & "] -  " & ex.Message
+            Return False
+        End Try
+
 
 
         If m_Counter = 0 Then
