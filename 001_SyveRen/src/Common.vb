@@ -18,6 +18,13 @@ Module Module1
         Try
             Dim listObjectsRequest = New Amazon.S3.Model.ListObjectsRequest With {.BucketName = bucketName}
             Dim response As Amazon.S3.Model.ListObjectsResponse = Await s3Client.ListObjectsAsync(listObjectsRequest)
+            ' The following pages, each after the last key of the one before, are added to the first.
+            Dim pagina As Amazon.S3.Model.ListObjectsResponse = response
+            Do While pagina.IsTruncated
+                listObjectsRequest.Marker = pagina.S3Objects.Last().Key
+                pagina = Await s3Client.ListObjectsAsync(listObjectsRequest)
+                response.S3Objects.AddRange(pagina.S3Objects)
+            Loop
 
             For Each s3Obj As Amazon.S3.Model.S3Object In response.S3Objects
                 ' The comparison is strict, so an object modified exactly at the cutoff is kept.

@@ -20,6 +20,13 @@ Module ModuleA
             ListRequest.BucketName = bucketName
 
             Dim listResponse As ListObjectsResponse = s3Client.ListObjects(ListRequest)
+            ' The following pages, each after the last key of the one before, are added to the first.
+            Dim pagina As ListObjectsResponse = listResponse
+            Do While pagina.IsTruncated
+                ListRequest.Marker = pagina.S3Objects.Last().Key
+                pagina = s3Client.ListObjects(ListRequest)
+                listResponse.S3Objects.AddRange(pagina.S3Objects)
+            Loop
 
             ' Para cada objeto no bucket, verificar a data e excluir se necessário
             For Each oObj As S3Object In listResponse.S3Objects

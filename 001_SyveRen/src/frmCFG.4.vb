@@ -40,7 +40,7 @@ Partial Public Class frmCFG
 
         End With
 
-        ' Both checks run before anything is written, so a rejected save leaves the profile as it
+        ' These checks run before anything is written, so a rejected save leaves the profile as it
         ' was.
         If chkSenhaZip.Checked And (ecrSenhaZip1.Text <> ecrSenhaZip2.Text) Then
             MostraMensagem(Me.ParentForm, "Validar Configuração",
@@ -50,6 +50,12 @@ Partial Public Class frmCFG
         ElseIf ecrS3Pasta.Text.Trim.Length = 0 And chkUsarS3.Checked = True Then
             MostraMensagem(Me.ParentForm, "Validar Configuração",
                            "Tem de indicar a pasta destino no S3", False)
+            Return False
+
+        ElseIf chkShe.Checked And ListShed.SelectedIndex + 1 = 2 And Not m_DiasSem.Any(Function(c) c IsNot Nothing AndAlso c.Checked) Then
+            ' A weekly schedule needs a day of the week (see the schedule below).
+            MostraMensagem(Me.ParentForm, "Validar Configuração",
+                           "Indicar o dia da semana no agendamento", False)
             Return False
         End If
 
@@ -413,7 +419,7 @@ Partial Public Class frmCFG
             pb.BorderStyle = BorderStyle.FixedSingle
         End If
     End Sub
-    Private Sub pBDS_MouseLeave(sender As Object, e As EventArgs) Handles pSheduler.MouseLeave, pDel.MouseLeave, pGravar.MouseLeave, pFTP.MouseLeave, pExit.MouseHover, pCopiar.MouseLeave, pBDS.MouseLeave, pZIP.MouseLeave
+    Private Sub pBDS_MouseLeave(sender As Object, e As EventArgs) Handles pSheduler.MouseLeave, pDel.MouseLeave, pGravar.MouseLeave, pFTP.MouseLeave, pExit.MouseLeave, pCopiar.MouseLeave, pBDS.MouseLeave, pZIP.MouseLeave
         Dim pb As PictureBox = CType(sender, PictureBox)
         If Not pb Is LastPIC Then
             pb.BorderStyle = BorderStyle.None
@@ -436,6 +442,7 @@ Partial Public Class frmCFG
             Call RegistarAlteracaoDados()
 
         End If
+        f.Dispose()
 
 
     End Sub

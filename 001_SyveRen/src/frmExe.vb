@@ -323,9 +323,10 @@ Public Class frmExe
             .SelectionLength = 0
             .Refresh()
             .Focus()
-            ' Focus is given to InfMsg first so that Ctrl+End scrolls that box. Because of this,
-            ' DisplayStatus must run on the UI thread, and worker code reaches it through Invoke.
-            SendKeys.Send("^{END}") '' Simulate key for the End key
+            ' The caret is at the end, so this scrolls that box to it (a key sent instead would go to
+            ' whichever window is active). DisplayStatus must run on the UI thread, and worker code
+            ' reaches it through Invoke.
+            .ScrollToCaret()
         End With
     End Sub
 
@@ -945,37 +946,46 @@ Public Class frmExe
         ' equal to the number of files found and is 0 when none were found.
         ReDim sListaFiles(0)
         iTamanho = sListaFiles.GetUpperBound(0)
-        With oSettings
-            For nFileItem As Integer = 1 To .CfgLinha(m_IndiceCfg).NumFilesCopy
+        ' An entry that cannot be listed (its folder is missing, or it has no folder) ends the
+        ' run with errors.
+        Try
+            With oSettings
+                For nFileItem As Integer = 1 To .CfgLinha(m_IndiceCfg).NumFilesCopy
 
-                sProcessFile = Rotinas.UtilityFunctions.SubstituirVarBakups(.CfgLinha(m_IndiceCfg).FilesCopy(nFileItem))
-                ' Each entry is either a folder, in which case its top-level files are taken
-                ' without subfolders, or a single file, or a folder followed by a search pattern.
-                ' Any other path, including one that does not exist, is treated as a pattern.
-                If Directory.Exists(sProcessFile) And Not File.Exists(sProcessFile) Then
-                    For Each foundFile As String In Directory.GetFiles(sProcessFile)
-                        ReDim Preserve sListaFiles(iTamanho)
-                        sListaFiles(iTamanho) = foundFile
-                        iTamanho += 1
-                    Next
+                    sProcessFile = Rotinas.UtilityFunctions.SubstituirVarBakups(.CfgLinha(m_IndiceCfg).FilesCopy(nFileItem))
+                    ' Each entry is either a folder, in which case its top-level files are taken
+                    ' without subfolders, or a single file, or a folder followed by a search pattern.
+                    ' Any other path, including one that does not exist, is treated as a pattern.
+                    If Directory.Exists(sProcessFile) And Not File.Exists(sProcessFile) Then
+                        For Each foundFile As String In Directory.GetFiles(sProcessFile)
+                            ReDim Preserve sListaFiles(iTamanho)
+                            sListaFiles(iTamanho) = foundFile
+                            iTamanho += 1
+                        Next
 
-                ElseIf Not (Directory.Exists(sProcessFile)) And File.Exists(sProcessFile) Then
-                    ReDim Preserve sListaFiles(iTamanho)
-                    sListaFiles(iTamanho) = sProcessFile
-                    iTamanho += 1
-                Else
-                    Dim sStr() As String = sProcessFile.Split("\"c, "/"c)
-                    Dim sFicheiro As String = sStr(sStr.Length - 1)
-                    ' The folder is the path minus the pattern and its separator. For example,
-                    ' C:\Bk\*.BAK (11 characters) minus 5 + 1 leaves C:\Bk.
-                    For Each foundFile As String In Directory.GetFiles(sProcessFile.Substring(0, sProcessFile.Length - (sFicheiro.Length + 1)), sFicheiro)
+                    ElseIf Not (Directory.Exists(sProcessFile)) And File.Exists(sProcessFile) Then
                         ReDim Preserve sListaFiles(iTamanho)
-                        sListaFiles(iTamanho) = foundFile
+                        sListaFiles(iTamanho) = sProcessFile
                         iTamanho += 1
-                    Next
-                End If
-            Next
-        End With
+                    Else
+                        Dim sStr() As String = sProcessFile.Split("\"c, "/"c)
+                        Dim sFicheiro As String = sStr(sStr.Length - 1)
+                        ' The folder is the path minus the pattern and its separator. For example,
+                        ' C:\Bk\*.BAK (11 characters) minus 5 + 1 leaves C:\Bk.
+                        For Each foundFile As String In Directory.GetFiles(sProcessFile.Substring(0, sProcessFile.Length - (sFicheiro.Length + 1)), sFicheiro)
+                            ReDim Preserve sListaFiles(iTamanho)
+                            sListaFiles(iTamanho) = foundFile
+                            iTamanho += 1
+                        Next
+                    End If
+                Next
+            End With
+        Catch ex As Exception
+            DisplayResults(String.Format("Erro ao obter a lista de ficheiros : {0}", ex.Message))
+            bErroExecutar = True
+            ConcluirCancelamentoSemMsg()
+            Exit Sub
+        End Try
         BarLista.Maximum = iTamanho
         bw.RunWorkerAsync()
 
@@ -1040,7 +1050,9 @@ Public Class frmExe
                     ' A failed copy is logged, and the loop goes on with the next file, so a
                     ' single failure does not stop the phase.
                     If err <> 1 Then
-                        Me.Invoke(New DisplayInfoDelegate(AddressOf DisplayResults), " Falha ao copiar " & fSource & " - com o erro nº " + err.ToString)
+                        ' CopyFileEx returns 0 on failure; the reason is the system's last error.
+                        Me.Invoke(New DisplayInfoDelegate(AddressOf DisplayResults), " Falha ao copiar " & fSource & " - com o erro nº " + Runtime.InteropServices.Marshal.GetLastWin32Error().ToString)
+
                     End If
 
 
@@ -1519,34 +1531,43 @@ Public Class frmExe
         ReDim sListaFiles(0)
         iTamanho = sListaFiles.GetUpperBound(0)
 
-        With oSettings
-            For nFileItem As Integer = 1 To .CfgLinha(m_IndiceCfg).NumFilesCloud
-                sProcessFile = Rotinas.UtilityFunctions.SubstituirVarBakups(.CfgLinha(m_IndiceCfg).FilesCloud(nFileItem))
+        ' An entry that cannot be listed (its folder is missing, or it has no folder) ends the
+        ' run with errors.
+        Try
+            With oSettings
+                For nFileItem As Integer = 1 To .CfgLinha(m_IndiceCfg).NumFilesCloud
+                    sProcessFile = Rotinas.UtilityFunctions.SubstituirVarBakups(.CfgLinha(m_IndiceCfg).FilesCloud(nFileItem))
 
-                If Directory.Exists(sProcessFile) And Not File.Exists(sProcessFile) Then
-                    For Each foundFile As String In Directory.GetFiles(sProcessFile)
+                    If Directory.Exists(sProcessFile) And Not File.Exists(sProcessFile) Then
+                        For Each foundFile As String In Directory.GetFiles(sProcessFile)
+                            ReDim Preserve sListaFiles(iTamanho)
+                            sListaFiles(iTamanho) = foundFile
+                            iTamanho += 1
+                        Next
+
+                    ElseIf Not (Directory.Exists(sProcessFile)) And File.Exists(sProcessFile) Then
+
                         ReDim Preserve sListaFiles(iTamanho)
-                        sListaFiles(iTamanho) = foundFile
+                        sListaFiles(iTamanho) = sProcessFile
                         iTamanho += 1
-                    Next
+                    Else
+                        Dim sStr() As String = sProcessFile.Split("\"c, "/"c)
+                        Dim sFicheiro As String = sStr(sStr.Length - 1)
+                        For Each foundFile As String In Directory.GetFiles(sProcessFile.Substring(0, sProcessFile.Length - (sFicheiro.Length + 1)), sFicheiro)
+                            ReDim Preserve sListaFiles(iTamanho)
+                            sListaFiles(iTamanho) = foundFile
+                            iTamanho += 1
+                        Next
+                    End If
 
-                ElseIf Not (Directory.Exists(sProcessFile)) And File.Exists(sProcessFile) Then
-
-                    ReDim Preserve sListaFiles(iTamanho)
-                    sListaFiles(iTamanho) = sProcessFile
-                    iTamanho += 1
-                Else
-                    Dim sStr() As String = sProcessFile.Split("\"c, "/"c)
-                    Dim sFicheiro As String = sStr(sStr.Length - 1)
-                    For Each foundFile As String In Directory.GetFiles(sProcessFile.Substring(0, sProcessFile.Length - (sFicheiro.Length + 1)), sFicheiro)
-                        ReDim Preserve sListaFiles(iTamanho)
-                        sListaFiles(iTamanho) = foundFile
-                        iTamanho += 1
-                    Next
-                End If
-
-            Next
-        End With
+                Next
+            End With
+        Catch ex As Exception
+            DisplayResults(String.Format("Erro no FTP : {0}", ex.Message))
+            bErroExecutar = True
+            ConcluirCancelamentoSemMsg()
+            Exit Sub
+        End Try
         BarLista.Maximum = iTamanho
         ' An empty list skips the upload and goes straight to Limpeza.
         If iTamanho = 0 Then

@@ -206,7 +206,7 @@ Public Class frmMain
         With Me.lblRight
             .Left = Me.barRight.Width + barRight.Left
             .Top = 0
-            .Height = .Height - L1
+            .Height = Me.MenuE.Height - L1
         End With
 
         With Me.lblRodaPe

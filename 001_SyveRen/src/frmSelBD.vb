@@ -85,40 +85,51 @@ Public Class frmSelBD
         ListBDS.Items.Clear()
 
         If bOk Then
-            Dim oCmd As SqlCommand = New SqlCommand
-            Dim oRs As SqlDataReader
+            ' A failed query shows its error as a failed connection does, and the connection is
+            ' closed (with its reader) whatever happens.
+            Try
+                Dim oCmd As SqlCommand = New SqlCommand
+                Dim oRs As SqlDataReader
 
-            oCmd.Connection = oConn
-            oCmd.CommandType = CommandType.Text
-            oCmd.CommandText = "SELECT NAME FROM MASTER..SYSDATABASES ORDER BY NAME"
-            ' Only the query uses the caller's timeout; CInt throws if the value exceeds the
-            ' Integer range, and 0 waits without limit.
-            oCmd.CommandTimeout = CInt(m_tempoCn)
+                oCmd.Connection = oConn
+                oCmd.CommandType = CommandType.Text
+                oCmd.CommandText = "SELECT NAME FROM MASTER..SYSDATABASES ORDER BY NAME"
+                ' Only the query uses the caller's timeout; CInt throws if the value exceeds the
+                ' Integer range, and 0 waits without limit.
+                oCmd.CommandTimeout = CInt(m_tempoCn)
 
-            oRs = oCmd.ExecuteReader
-            Do While oRs.Read = True
-                sBD = Trim(oRs.GetString(oRs.GetOrdinal("NAME")))
+                oRs = oCmd.ExecuteReader
+                Do While oRs.Read = True
+                    sBD = Trim(oRs.GetString(oRs.GetOrdinal("NAME")))
 
-                bAdd = False
-                For i = 0 To m_lista.Items.Count - 1
-                    ' Names are compared case-insensitively, so a listed name in any case ticks
-                    ' the server's database.
-                    If CStr(m_lista.Items(i)).ToUpper = sBD.ToUpper Then
-                        bAdd = True
-                        ListBDS.Items.Add(sBD, True)
-                        Exit For
+                    bAdd = False
+                    For i = 0 To m_lista.Items.Count - 1
+                        ' Names are compared case-insensitively, so a listed name in any case ticks
+                        ' the server's database.
+                        If CStr(m_lista.Items(i)).ToUpper = sBD.ToUpper Then
+                            bAdd = True
+                            ListBDS.Items.Add(sBD, True)
+                            Exit For
+                        End If
+                    Next
+
+                    If Not bAdd Then
+                        ListBDS.Items.Add(sBD, False)
                     End If
-                Next
+                Loop
+                ' Mono does not redraw the tick of the last item added checked.
+                ListBDS.Invalidate()
 
-                If Not bAdd Then
-                    ListBDS.Items.Add(sBD, False)
-                End If
-            Loop
-            ' Mono does not redraw the tick of the last item added checked.
-            ListBDS.Invalidate()
-
-            OK_Button.Enabled = True
-            Clear_Button.Enabled = True
+                OK_Button.Enabled = True
+                Clear_Button.Enabled = True
+            Catch ex As Exception
+                LblMsg.Text = ex.Message
+                LblMsg.Visible = True
+                panBase.Enabled = False
+                Clear_Button.Enabled = False
+            Finally
+                oConn.Close()
+            End Try
 
         End If
 

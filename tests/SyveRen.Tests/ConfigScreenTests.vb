@@ -80,6 +80,35 @@ Public Class ConfigScreenTests
         Assert.Single(File.ReadAllLines(sPasta & "Cfg.txt"))
     End Sub
 
+    <Fact>
+    Public Sub AgendamentoSemanalSemDia_RecusaSemPerderASenhaDoEmail()
+        Dim sPasta As String = NovaPasta()
+        Dim m As New ClsMultiCfg("1")
+        m.CarregarConfiguracao(False, False, sPasta)
+        Dim f = Abrir(m)
+        CType(Campo(f, "chkSenhaEmail"), CheckBox).Checked = True
+        Escrever(f, "ecrSenhaEmail", "mailpw")
+        Gravar(f)
+
+        m = New ClsMultiCfg("1")
+        m.CarregarConfiguracao(False, False, sPasta)
+        f = Abrir(m)
+        CType(Campo(f, "chkShe"), CheckBox).Checked = True
+        CType(Campo(f, "ListShed"), ComboBox).SelectedIndex = 1
+        Using d As New RespostaDialogos(DialogResult.OK)
+            Gravar(f)
+            Assert.Contains("Indicar o dia da semana no agendamento", String.Join("|", d.Textos))
+        End Using
+        CType(Campo(f, "dw2"), CheckBox).Checked = True
+        Gravar(f)
+        Assert.True(f.IsDisposed)
+
+        m = New ClsMultiCfg("1")
+        m.CarregarConfiguracao(False, False, sPasta)
+        Assert.Equal("0100000", m.CfgLinha(1).ShedulerDay)
+        Assert.Equal("mailpw", m.CfgLinha(1).EmailSenha)
+    End Sub
+
 End Class
 
 Public Class PasswordAndMailTests

@@ -142,6 +142,27 @@ Public Class ExecutionTests
         Assert.Contains("Processo terminou com erros...", Executar(f))
         Assert.False(File.Exists(sPasta & "destino/a.txt"))
         f.Dispose()
+
+        ' A copy entry, then an FTP entry, whose folder is missing.
+        c = Configuracao(sPasta)
+        c.AddFileCopy(sPasta & "nao_existe/*.txt")
+        Gravar(c)
+        f = Abrir(False)
+        sEcra = Executar(f)
+        Assert.Contains("Processo terminou com erros...", sEcra)
+        Assert.Contains("Erro ao obter a lista de ficheiros : ", sEcra)
+        f.Dispose()
+
+        c = Configuracao(sPasta)
+        c.CloudTipo = ClsConfigCopy.enumCloud.Ftp
+        c.AddFileFTP(sPasta & "nao_existe/*.txt")
+        c.CloudDestino = "ftp://" & ServidorFtp()(0)
+        Gravar(c)
+        f = Abrir(False)
+        sEcra = Executar(f)
+        Assert.Contains("Processo terminou com erros...", sEcra)
+        Assert.Contains("Erro no FTP : ", sEcra)
+        f.Dispose()
     End Sub
 
     <Fact>
