@@ -25,6 +25,8 @@ Public Class EventLogger
             Return True
         Catch ex As Exception
             Return False
+        Finally
+            objEventLog.Dispose()
         End Try
     End Function
 End Class
@@ -40,6 +42,7 @@ Public Class FileIO
             sw.Close()
 
         Catch ex As Exception
+            If sw IsNot Nothing Then sw.Close()
         End Try
     End Sub
 End Class

@@ -180,6 +180,9 @@ Public Class SsBakWinSrv
         Catch ex As Exception
             Mensagem = "Falha grave no arranque" & vbCrLf.ToString & ex.Message
             EventLogger.WriteToEventLog(Mensagem, EventLogEntryType.Error)
+            ' As after a failed check: the first tick stops the service.
+            bGoNextStep = False
+            Tmr.Enabled = True
         End Try
     End Sub
     Protected Overrides Sub OnStop()
