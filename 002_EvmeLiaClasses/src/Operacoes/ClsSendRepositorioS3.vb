@@ -251,6 +251,22 @@ Namespace Operacoes
             Return Uri.UnescapeDataString(baseUri.MakeRelativeUri(fullUri).ToString()).Replace("\", "/")
         End Function
 
+        ''' <summary>
+        ''' One ListObjectsV2 call returns at most one page of keys. The following pages, asked for
+        ''' with each page's continuation token, are added to the first, so the answer holds every
+        ''' object of the request.
+        ''' </summary>
+        Friend Shared Async Function ListarTodasAsPaginasAsync(client As IAmazonS3, request As ListObjectsV2Request) As Threading.Tasks.Task(Of ListObjectsV2Response)
+            Dim resposta As ListObjectsV2Response = Await client.ListObjectsV2Async(request)
+            Dim pagina As ListObjectsV2Response = resposta
+            Do While pagina.IsTruncated
+                request.ContinuationToken = pagina.NextContinuationToken
+                pagina = Await client.ListObjectsV2Async(request)
+                resposta.S3Objects.AddRange(pagina.S3Objects)
+            Loop
+            Return resposta
+        End Function
+
         Private Function BuildS3Config() As AmazonS3Config
             Dim config As New AmazonS3Config()
             ' A configured endpoint takes precedence, and the region is used only when no endpoint
@@ -304,26 +320,13 @@ Namespace Operacoes
 
             Try
                 Dim credentials = New BasicAWSCredentials(oSettings.S3AccessKey, oSettings.S3Secretkey)
-                Dim config = New AmazonS3Config() With {.ServiceURL = oSettings.S3EndPoint}
-
-
-                ' A region would replace the endpoint: it is used only when no endpoint is set.
-                If Not String.IsNullOrEmpty(oSettings.S3Region) AndAlso String.IsNullOrEmpty(oSettings.S3EndPoint) Then
-                    config.RegionEndpoint = Global.Amazon.RegionEndpoint.GetBySystemName(oSettings.S3Region)
-                End If
+                Dim config = BuildS3Config()
 
                 Using client = New AmazonS3Client(credentials, config)
 
                     Dim request = New ListObjectsV2Request With {.BucketName = oSettings.S3Bucket}
                     request.Prefix = prefix
-                    Dim response = Await client.ListObjectsV2Async(request)
-                    ' The following pages are added to the first, so every object is summed.
-                    Dim oPagina As ListObjectsV2Response = response
-                    Do While oPagina.IsTruncated
-                        request.ContinuationToken = oPagina.NextContinuationToken
-                        oPagina = Await client.ListObjectsV2Async(request)
-                        response.S3Objects.AddRange(oPagina.S3Objects)
-                    Loop
+                    Dim response = Await ListarTodasAsPaginasAsync(client, request)
 
                     For Each obj In response.S3Objects
                         totalBytes += obj.Size
@@ -365,9 +368,7 @@ Namespace Operacoes
 
             Try
                 Dim credentials As New BasicAWSCredentials(oSettings.S3AccessKey, oSettings.S3Secretkey)
-                Dim s3Config As New AmazonS3Config With {.ServiceURL = oSettings.S3EndPoint}
-                ' A region would replace the endpoint: it is used only when no endpoint is set.
-                If oSettings.S3Region.Length > 0 And oSettings.S3EndPoint.Length = 0 Then s3Config.RegionEndpoint = RegionEndpoint.GetBySystemName(oSettings.S3Region)
+                Dim s3Config As AmazonS3Config = BuildS3Config()
 
                 Dim s3Client As New AmazonS3Client(credentials, s3Config)
 
@@ -474,9 +475,7 @@ Namespace Operacoes
 
             Try
                 Dim credentials = New BasicAWSCredentials(oSettings.S3AccessKey, oSettings.S3Secretkey)
-                Dim s3Config = New AmazonS3Config With {.ServiceURL = oSettings.S3EndPoint}
-                ' A region would replace the endpoint: it is used only when no endpoint is set.
-                If oSettings.S3Region.Length > 0 And oSettings.S3EndPoint.Length = 0 Then s3Config.RegionEndpoint = RegionEndpoint.GetBySystemName(oSettings.S3Region)
+                Dim s3Config = BuildS3Config()
 
                 Dim oClient As New AmazonS3Client(credentials, s3Config)
                 Dim s3Client = New AmazonS3Client(credentials, s3Config)
@@ -488,14 +487,7 @@ Namespace Operacoes
                 If oSettings.S3Pasta.Length > 0 Then
                     listRequest.Prefix = NormalizePrefix(oSettings.S3Pasta)
                 End If
-                Dim listResponse As ListObjectsV2Response = Await s3Client.ListObjectsV2Async(listRequest)
-                ' The following pages are added to the first, so every object is examined.
-                Dim oPagina As ListObjectsV2Response = listResponse
-                Do While oPagina.IsTruncated
-                    listRequest.ContinuationToken = oPagina.NextContinuationToken
-                    oPagina = Await s3Client.ListObjectsV2Async(listRequest)
-                    listResponse.S3Objects.AddRange(oPagina.S3Objects)
-                Loop
+                Dim listResponse As ListObjectsV2Response = Await ListarTodasAsPaginasAsync(s3Client, listRequest)
 
                 Dim oResl As Boolean
                 ' Failures while reporting the count are ignored, so the cleanup still runs.

@@ -247,13 +247,7 @@ Public Class ClsSendRepositorioS3Copia
         m_MsgTask = ""
         Try
             Dim creds As New BasicAWSCredentials(oSettings.S3AccessKey, oSettings.S3Secretkey)
-            Dim cfg = New AmazonS3Config With {
-                .ServiceURL = oSettings.S3EndPoint
-            }
-            ' A region would replace the endpoint: it is used only when no endpoint is set.
-            If oSettings.S3Region.Length > 0 And oSettings.S3EndPoint.Length = 0 Then
-                cfg.RegionEndpoint = RegionEndpoint.GetBySystemName(oSettings.S3Region)
-            End If
+            Dim cfg = BuildS3Config()
             Dim s3Client As New AmazonS3Client(creds, cfg)
             Dim transferUtility As New TransferUtility(s3Client)
             Dim uploadRequest As New TransferUtilityUploadRequest()
@@ -351,13 +345,7 @@ Public Class ClsSendRepositorioS3Copia
         m_ErroTask = 0 : m_MsgTask = ""
         Try
             Dim creds As New BasicAWSCredentials(oSettings.S3AccessKey, oSettings.S3Secretkey)
-            Dim cfg = New AmazonS3Config With {
-                .ServiceURL = oSettings.S3EndPoint
-            }
-            ' A region would replace the endpoint: it is used only when no endpoint is set.
-            If oSettings.S3Region.Length > 0 And oSettings.S3EndPoint.Length = 0 Then
-                cfg.RegionEndpoint = RegionEndpoint.GetBySystemName(oSettings.S3Region)
-            End If
+            Dim cfg = BuildS3Config()
             Dim s3ClientTest As New AmazonS3Client(creds, cfg)
             Dim s3Client As New AmazonS3Client(creds, cfg)
 
@@ -368,15 +356,8 @@ Public Class ClsSendRepositorioS3Copia
             If oSettings.S3Pasta.Length > 0 Then
                 listRequest.Prefix = NormalizePrefix(oSettings.S3Pasta)
             End If
-            ' One ListObjectsV2 call returns at most one page of up to 1000 keys: the following
-            ' pages are added to the first, so every key is examined.
-            Dim listFiles = Await s3Client.ListObjectsV2Async(listRequest)
-            Dim oPagina As ListObjectsV2Response = listFiles
-            Do While oPagina.IsTruncated
-                listRequest.ContinuationToken = oPagina.NextContinuationToken
-                oPagina = Await s3Client.ListObjectsV2Async(listRequest)
-                listFiles.S3Objects.AddRange(oPagina.S3Objects)
-            Loop
+            ' Every page of the listing is examined.
+            Dim listFiles = Await ClsSendRepositorioS3.ListarTodasAsPaginasAsync(s3Client, listRequest)
 
             RaiseEvent OnDeleteFilesNumber(listFiles.S3Objects.Count)
             If m_bInfoReduzida = False Then
