@@ -8,14 +8,6 @@ Imports EvmeLia.Classes.Geral
 Partial Public Class frmCFG
   Inherits System.Windows.Forms.Form
 
-#Region "Windows Form Designer generated code "
-#End Region
-
-#Region " Variables"
-
-#End Region
-
-
   ''' <summary>
   ''' Enables or greys out the ZIP controls as one group, following the given checkbox.
   ''' </summary>

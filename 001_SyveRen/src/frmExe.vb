@@ -88,14 +88,13 @@ Public Class frmExe
         myWidth = pWidth
         myHeight = pHeight
         m_hasp = New Base.ClsHaspDisc
-        oSettings = New Geral.ClsMultiCfg(m_hasp.GetMachineID
-            )
+        oSettings = New Geral.ClsMultiCfg(m_hasp.GetMachineID)
         oLicenca = ObjLic
         bExeAuto = bAuto
         bErroExecutar = False
     End Sub
 
-    Private Sub frmCFG_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmExe_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Dim j, i As Integer
 
@@ -273,13 +272,13 @@ Public Class frmExe
         End With
 
     End Sub
-    Private Sub pTesteEmail_Entrar(sender As Object, e As EventArgs) Handles pExit.MouseHover
+    Private Sub pExit_MouseHover(sender As Object, e As EventArgs) Handles pExit.MouseHover
 
         Dim org As PictureBox = CType(sender, PictureBox)
         org.BorderStyle = BorderStyle.FixedSingle
 
     End Sub
-    Private Sub pTesteEmail_Sair(sender As Object, e As EventArgs) Handles pExit.MouseLeave
+    Private Sub pExit_MouseLeave(sender As Object, e As EventArgs) Handles pExit.MouseLeave
         Dim org As PictureBox = CType(sender, PictureBox)
         org.BorderStyle = BorderStyle.None
     End Sub
@@ -342,7 +341,7 @@ Public Class frmExe
     ''' While a job runs, the form never closes here. Choosing to interrupt only requests a stop on
     ''' every running part and writes the history at that moment.
     ''' </summary>
-    Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub frmExe_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
 
         If isExecuting Then
             If Cyraren.Rotinas.Dialogos.MostraMensagem(Me.ParentForm, "Informação", "Pretende interromper esta operação?", True) Then
@@ -1452,7 +1451,7 @@ Public Class frmExe
                 If BarItem.Maximum = 1 Then
 
                     Dim myTotalBytesToTransfer = e.TotalBytesToTransfer
-                    Dim FilesizesLimit = 2147483647L
+                    Dim FilesizesLimit As Long = Integer.MaxValue
                     _progress2MaxFactor = 0
                     Do While myTotalBytesToTransfer > FilesizesLimit
                         myTotalBytesToTransfer = CType(myTotalBytesToTransfer / 2, Long)
@@ -1472,12 +1471,12 @@ Public Class frmExe
                 InfoItem.Text = String.Format("Compactar {0}...", e.CurrentEntry.FileName)
                 _LastFileCompress = e.CurrentEntry.FileName
 
-                Dim Wert As Integer
+                Dim iValor As Integer
 
-                Wert = CType((e.BytesTransferred >> _progress2MaxFactor), Integer)
+                iValor = CType((e.BytesTransferred >> _progress2MaxFactor), Integer)
                 ' The value is clamped so it never exceeds Maximum, which would make the
                 ' ProgressBar throw.
-                BarItem.Value = CType(IIf(Wert >= BarItem.Maximum, BarItem.Maximum, Wert), Integer)
+                BarItem.Value = CType(IIf(iValor >= BarItem.Maximum, BarItem.Maximum, iValor), Integer)
 
                 Me.Update()
             End If
@@ -1694,7 +1693,7 @@ Public Class frmExe
         ' A new object is created for each phase. Assigning a WithEvents field moves the Handles
         ' bindings to the new instance.
         MyObjS3 = New Operacoes.ClsSendRepositorioS3(oSettings.CfgLinha(m_IndiceCfg))
-        ' These flags tell Form1_FormClosing which running job to stop.
+        ' These flags tell frmExe_FormClosing which running job to stop.
         isRepS3ON = True
         MyObjS3.DoSendFilesS3()
     End Sub
@@ -1823,7 +1822,7 @@ Public Class frmExe
         ' OnSendFileEnd stops it.
         TimerItem.Enabled = True
     End Sub
-    Private Sub MyAzure_OnSendFileBegin(ByVal sMgs As String, ByVal bUp As Boolean) Handles MyObjS3.OnSendFileBegin
+    Private Sub MyObjS3_OnSendFileBegin(ByVal sMgs As String, ByVal bUp As Boolean) Handles MyObjS3.OnSendFileBegin
         Try
             With BarLista
                 .Value += 1

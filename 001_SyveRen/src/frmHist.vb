@@ -21,7 +21,7 @@ Public Class frmHist
         eColorBack = Color.LightGray
         eColorTextBack = Color.Black
     End Sub
-    Private Sub frmCFG_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmHist_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
         HelpProvider1.HelpNamespace = My.Application.Info.DirectoryPath & "\" & Classes.Rotinas.UtilityFunctions.MyHelpFile()
         Me.Left = myLeft
@@ -44,19 +44,19 @@ Public Class frmHist
             .Select(.TextLength, 0)
         End With
     End Sub
-    Private Sub frmCFG_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub frmHist_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' Colocar no meio
         Me.btGoDel.Top = Me.btGoUP.Top + Me.btGoUP.Height + (Me.btGoDown.Top - (Me.btGoUP.Top + Me.btGoUP.Height)) \ 2
         Me.btGoDel.Top = Me.btGoDel.Top - (Me.btGoDel.Height \ 2)
 
     End Sub
 
-#Region "BotoesSupeiores"
+#Region "BotoesSuperiores"
 #Region "Efeitos"
-    Private Sub pTesteEmail_Entrar(sender As Object, e As System.EventArgs) Handles btGoUP.MouseHover, btGoDown.MouseHover, pExit.MouseHover
+    Private Sub pExit_MouseHover(sender As Object, e As System.EventArgs) Handles btGoUP.MouseHover, btGoDown.MouseHover, pExit.MouseHover
         CType(sender, System.Windows.Forms.PictureBox).BorderStyle = BorderStyle.FixedSingle
     End Sub
-    Private Sub pTesteEmail_Sair(sender As Object, e As System.EventArgs) Handles btGoUP.MouseLeave, btGoDown.MouseLeave, pExit.MouseLeave
+    Private Sub pExit_MouseLeave(sender As Object, e As System.EventArgs) Handles btGoUP.MouseLeave, btGoDown.MouseLeave, pExit.MouseLeave
         CType(sender, System.Windows.Forms.PictureBox).BorderStyle = BorderStyle.None
     End Sub
 #End Region

@@ -32,8 +32,8 @@ Public Class frmMain
     Private mvarShedulerTime As String
     Private m_lastdate As Date
     Private m_nextdate As Date
-    Private MySrvStaus As String
-    Private LastSrvStaus As String
+    Private MySrvStatus As String
+    Private LastSrvStatus As String
     Private mySrvBotao As EstadoServico
     Private bExeAuto As Boolean
     Private bDesliga As Boolean
@@ -56,11 +56,11 @@ Public Class frmMain
         ' m_EcrON tracks the screen in front, and bthelp_Click picks the help topic from it.
         m_EcrON = Me
         ' Reads the service before Load so the Ligar button already matches its state.
-        MostraServiceSatus()
+        MostraServiceStatus()
         Me.bExeAuto = bAuto
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Dim d As Date
         d = Now
         bDesliga = False
@@ -163,7 +163,7 @@ Public Class frmMain
         End With
     End Sub
 
-    Private Sub Form1_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Resize
+    Private Sub frmMain_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Resize
         'Form resize
         Dim W As Integer
         Dim L1 As Integer, L2 As Integer
@@ -254,7 +254,7 @@ Public Class frmMain
                 If MyServiceStatus() = "Running" Then
                     ' Saved before Stop so TimerSrv_Tick can tell when the status has moved away
                     ' from it.
-                    Me.LastSrvStaus = "Running"
+                    Me.LastSrvStatus = "Running"
                     ServiceSS.Stop()
                 End If
             Catch ex As Exception
@@ -265,7 +265,7 @@ Public Class frmMain
             Try
                 If MyServiceStatus() = "Stopped" Then
                     ' Saved before Start for the same reason as in the Stop branch.
-                    Me.LastSrvStaus = "Stopped"
+                    Me.LastSrvStatus = "Stopped"
                     'Ainda não está ativo
                     ServiceSS.Start()
                 End If
@@ -281,7 +281,7 @@ Public Class frmMain
         Me.btClose.BackColor = Color.Aqua
     End Sub
 
-    Private Sub btMin_Click(ByVal sender As Object, ByVal e As EventArgs) _
+    Private Sub btMin_MouseHover(ByVal sender As Object, ByVal e As EventArgs) _
         Handles bthelp.MouseHover, btMin.MouseHover
         CType(sender, PictureBox).BackColor = Color.LightGray
     End Sub
@@ -289,7 +289,7 @@ Public Class frmMain
     Private Sub BtClose_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles btClose.MouseLeave, btMin.MouseLeave, bthelp.MouseLeave
         CType(sender, PictureBox).BackColor = Me.TituloForm.BackColor
     End Sub
-    Private Sub btMin_Click_1(ByVal sender As Object, ByVal e As EventArgs) Handles btMin.Click
+    Private Sub btMin_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btMin.Click
 
         ' Gives the minimized window a caption, since no other form text is set.
         Me.Text = Me.lblTitulo.Text
@@ -411,7 +411,7 @@ Public Class frmMain
         End If
     End Sub
 
-    Private Sub MostraServiceSatus()
+    Private Sub MostraServiceStatus()
         Dim bNoExiste As Boolean
         Dim s As String
         bNoExiste = False
@@ -503,7 +503,7 @@ Public Class frmMain
         Catch ex As Exception
             s = ""
         End Try
-        Me.MySrvStaus = s
+        Me.MySrvStatus = s
         Return s
     End Function
 
@@ -519,7 +519,7 @@ Public Class frmMain
 
         Try
             s = ServiceSS.Status.ToString
-            If Not (InStr(s, "Pend") > 0) And Not (s = Me.LastSrvStaus) Then
+            If Not (InStr(s, "Pend") > 0) And Not (s = Me.LastSrvStatus) Then
                 bOK = False
             End If
         Catch ex As Exception
@@ -530,7 +530,7 @@ Public Class frmMain
         ' Disabled while the display refreshes and then set back to bOK, so a finished transition
         ' leaves the timer off.
         Me.TimerSrv.Enabled = False
-        Me.MostraServiceSatus()
+        Me.MostraServiceStatus()
         Me.TimerSrv.Enabled = bOK
     End Sub
 

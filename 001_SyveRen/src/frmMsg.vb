@@ -69,7 +69,7 @@ Public Class frmMSG
     ''' Setting the size inside AjustaDimensao raises Resize again. It settles once the computed
     ''' size equals the current one.
     ''' </summary>
-    Private Sub Form1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub frmMsg_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         AjustaDimensao()
     End Sub
 
@@ -125,7 +125,7 @@ Public Class frmMSG
         btClose.BackColor = System.Drawing.Color.Aqua
     End Sub
 
-    Private Sub btMin_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bthelp.MouseHover
+    Private Sub bthelp_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles bthelp.MouseHover
         DirectCast(sender, PictureBox).BackColor = Color.LightGray
     End Sub
 

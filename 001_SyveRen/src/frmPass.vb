@@ -48,7 +48,7 @@ Public Class frmPass
         ecrPass1.Enabled = True
         ecrPass2.Enabled = True
 
-        Dim bSouPar As Boolean = True
+        Dim bSenhasIguais As Boolean = True
 
         If bSenha Then
 
@@ -83,10 +83,10 @@ Public Class frmPass
 
                 If password <> confirmPassword Then
                     MessageBox.Show("As senhas não coincidem.", "Erro", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                    bSouPar = False
+                    bSenhasIguais = False
                 End If
 
-                If bSouPar Then
+                If bSenhasIguais Then
 
                     Try
                         PasswordManager.SetPassword(password)
@@ -112,7 +112,7 @@ Public Class frmPass
 
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btCancel.Click
+    Private Sub btCancel_Click(sender As Object, e As EventArgs) Handles btCancel.Click
         Me.DialogResult = DialogResult.Cancel
         Me.Close()
 

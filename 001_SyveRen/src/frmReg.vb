@@ -112,7 +112,7 @@ Public Class frmReg
         btClose.BackColor = System.Drawing.Color.Aqua
     End Sub
 
-    Private Sub btMin_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bthelp.MouseHover
+    Private Sub bthelp_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles bthelp.MouseHover
         CType(sender, PictureBox).BackColor = System.Drawing.Color.LightGray
     End Sub
 
@@ -133,7 +133,7 @@ Public Class frmReg
 
         Dim bErro As Boolean = False
         Dim sBody As New StringBuilder
-        Dim backErr As frmMSG
+        Dim fMsg As frmMSG
         Dim iTipoLic As Integer = ecrTipo.SelectedIndex
 
         ' Minor is padded to two digits and Build to three, so 3.5.42 appears as "3.05.042".
@@ -180,15 +180,15 @@ Public Class frmReg
 
             ' On failure the error text from Mensagem is shown instead of the success message.
             If Not .EnviarEmail(sBody.ToString) Then
-                backErr = New frmMSG(Me, "Envio de email", .Mensagem, False)
+                fMsg = New frmMSG(Me, "Envio de email", .Mensagem, False)
                 bErro = True
             Else
-                backErr = New frmMSG(Me, "Envio de email", "Email enviado com sucesso...", False)
+                fMsg = New frmMSG(Me, "Envio de email", "Email enviado com sucesso...", False)
             End If
 
             ' The result is shown modally before returning, so the caller closes only after the
             ' user dismisses it.
-            backErr.ShowDialog()
+            fMsg.ShowDialog()
         End With
 
         Return bErro

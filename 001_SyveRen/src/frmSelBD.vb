@@ -209,7 +209,7 @@ Public Class frmSelBD
         btClose.BackColor = Color.Aqua
     End Sub
 
-    Private Sub btMin_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bthelp.MouseHover
+    Private Sub bthelp_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles bthelp.MouseHover
         CType(sender, PictureBox).BackColor = Color.LightGray
     End Sub
 

@@ -30,13 +30,13 @@ Public Class frmSendE
 
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pEnviar.Click
-        Dim m_myoutlook As frmMSG
-        Dim m_msgs As String
+        Dim fMsg As frmMSG
+        Dim sMsg As String
 
-        m_msgs = ecrMsg.Text
+        sMsg = ecrMsg.Text
         ' Order matters: CRLF must become LF before lone CR is handled, or each Windows line break
         ' would turn into two <BR>. Example: "a" + vbCrLf + "b" becomes "a<BR>b".
-        m_msgs = m_msgs.Replace(vbCrLf, vbLf).Replace(vbCr, vbLf).Replace(vbLf, "<BR>")
+        sMsg = sMsg.Replace(vbCrLf, vbLf).Replace(vbCr, vbLf).Replace(vbLf, "<BR>")
         ' A fresh object per click, so recipients added by an earlier attempt are not carried
         ' over.
         objMail = New EvmeLia.Classes.Mail.clsMail
@@ -51,12 +51,12 @@ Public Class frmSendE
             .MsgIsHTML = True
             ' On failure the object's Mensagem text is shown to the user instead of the success
             ' note.
-            If (.EnviarEmail(m_msgs) = False) Then
-                m_myoutlook = New frmMSG(Me, "Envio de email", .Mensagem, False)
+            If (.EnviarEmail(sMsg) = False) Then
+                fMsg = New frmMSG(Me, "Envio de email", .Mensagem, False)
             Else
-                m_myoutlook = New frmMSG(Me, "Envio de email", "Email enviado com sucesso...", False)
+                fMsg = New frmMSG(Me, "Envio de email", "Email enviado com sucesso...", False)
             End If
-            m_myoutlook.ShowDialog()
+            fMsg.ShowDialog()
         End With
     End Sub
 
@@ -91,7 +91,7 @@ Public Class frmSendE
         btClose.BackColor = Color.Aqua
     End Sub
 
-    Private Sub btMin_Click(sender As Object, e As EventArgs) Handles bthelp.MouseHover
+    Private Sub bthelp_MouseHover(sender As Object, e As EventArgs) Handles bthelp.MouseHover
         DirectCast(sender, PictureBox).BackColor = Color.LightGray
     End Sub
 

@@ -25,7 +25,7 @@ Public Class frmSplash
     End Sub
     Dim bSplash As Boolean
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSplash_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The help file is looked up beside the executable, replacing the path set in the
         ' designer.
@@ -38,7 +38,7 @@ Public Class frmSplash
         Timer1.Enabled = bSplash
     End Sub
 
-    Private Sub Form1_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseClick
+    Private Sub frmSplash_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseClick
         If bSplash Then
             Me.Close()
         End If
