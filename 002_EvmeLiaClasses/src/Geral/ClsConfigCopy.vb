@@ -615,24 +615,24 @@ Public Class ClsConfigCopy
     End Sub
 
     ''' <summary>
-    ''' Cloud types: 1 is FTP, 2 is Azure and 3 is S3, matching the labels in MostraConfiguracao. A
-    ''' type applies only when at least one cloud file is listed.
+    ''' Cloud types (enumCloud), matching the labels in MostraConfiguracao. A type applies only
+    ''' when at least one cloud file is listed.
     ''' </summary>
     Public ReadOnly Property TemFTP() As Boolean
         Get
-            TemFTP = mvarNumFilesCloud > 0 And mvarCloudTipo = 1
+            TemFTP = mvarNumFilesCloud > 0 And mvarCloudTipo = enumCloud.Ftp
         End Get
     End Property
 
     Public ReadOnly Property TemAZURE() As Boolean
         Get
-            TemAZURE = mvarNumFilesCloud > 0 And mvarCloudTipo = 2
+            TemAZURE = mvarNumFilesCloud > 0 And mvarCloudTipo = enumCloud.Azure
         End Get
     End Property
 
     Public ReadOnly Property TemRepS3() As Boolean
         Get
-            TemRepS3 = mvarNumFilesCloud > 0 And mvarCloudTipo = 3
+            TemRepS3 = mvarNumFilesCloud > 0 And mvarCloudTipo = enumCloud.S3
         End Get
     End Property
 
@@ -661,7 +661,7 @@ Public Class ClsConfigCopy
         None = 0
         Ftp = 1
         Azure = 2
-        s3 = 3
+        S3 = 3
     End Enum
 
     Public Property CloudTipo() As Integer
@@ -841,7 +841,7 @@ Public Class ClsConfigCopy
         ReDim m_ArrayDirLimpar(NumDirLimpar)
 
         TempoCn = 120
-        mvarCloudTipo = 1
+        mvarCloudTipo = enumCloud.Ftp
 
         mvarShedulerDay = CStr(1)
         mvarShedulerType = -1
@@ -1601,10 +1601,9 @@ Public Class ClsConfigCopy
                 Next iLoop
             End If
 
-            ' Credentials are written only for the current cloud type. FTP and Azure (1 and 2)
-            ' share the "JU"/"KU"/"OU" fields, and S3 (3) uses the S1 to S7 fields.
-            nCount = CloudTipo
-            If nCount = 1 Or nCount = 2 Then
+            ' Credentials are written only for the current cloud type. FTP and Azure share the
+            ' "JU"/"KU"/"OU" fields, and S3 uses the S1 to S7 fields.
+            If CloudTipo = enumCloud.Ftp Or CloudTipo = enumCloud.Azure Then
 
                 If CloudDestino.Length > 0 Then
                     fso.WriteLine("JU=" & CloudDestino)
@@ -1615,7 +1614,7 @@ Public Class ClsConfigCopy
                 If CloudSenha.Length > 0 Then
                     fso.WriteLine("OU=" & CodificarSenha(CloudSenha, "WEB" & m_HaspID))
                 End If
-            ElseIf nCount = 3 Then
+            ElseIf CloudTipo = enumCloud.S3 Then
                 If Me.S3AccessKey.Length > 0 Then
                     fso.WriteLine("S1=" & Me.S3AccessKey)
                 End If

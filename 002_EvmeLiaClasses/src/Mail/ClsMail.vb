@@ -226,7 +226,7 @@ Public Class clsMail
     ''' is sent with an empty body.
     ''' </summary>
     Public Function EnviarEmail(ByVal MyMsgHTML As String) As Boolean
-        Dim B As Boolean = False
+        Dim bOk As Boolean = False
         Dim AuxStr As String = ""
 
         Dim MyMsgFile As String
@@ -249,11 +249,11 @@ Public Class clsMail
             MyMsgAux = MyMsgAux.Replace(Chr(13), Chr(10))
             MyMsgAux = MyMsgAux.Replace(Chr(10), "<BR>")
             MyMsgFile = MyMsgAux
-            B = True
+            bOk = True
         Else
 
             If (sMyPath.Trim().Length = 0) Then
-                B = True
+                bOk = True
                 MyMsgFile = ""
             Else
                 Try
@@ -270,18 +270,18 @@ Public Class clsMail
 
                     ' terminar leitura
                     f.Close()
-                    B = True
+                    bOk = True
 
                 Catch e As System.IO.IOException
                     Mensagem = "ERRO na abertura de " & sMyPath & " > " & e.Message
-                    B = False
+                    bOk = False
                 End Try
             End If
 
         End If
 
         ' envia MAIL
-        If (B) Then
+        If (bOk) Then
             Try
                 Dim SmtpMail As New System.Net.Mail.SmtpClient(SMTP_Envio)
                 ' SMTP_User must be a valid address. It is both the sender and the credential user
@@ -314,11 +314,11 @@ Public Class clsMail
                     msg.Subject = Assunto
                     msg.IsBodyHtml = MsgIsHTML
                     msg.Body = MyMsgFile
-                    B = True
+                    bOk = True
 
                 Catch ex As Exception
                     m_Mensagem = "Construir Mensagem:" + ex.Message
-                    B = False
+                    bOk = False
                 End Try
 
                 ' Ficheiros attachment-> adicionar
@@ -334,13 +334,13 @@ Public Class clsMail
 
                 Catch ex As Exception
                     Mensagem = "Anexar Ficheiro:" + ex.Message
-                    B = False
+                    bOk = False
 
                 End Try
 
-                If (B) Then
+                If (bOk) Then
                     Try
-                        B = True
+                        bOk = True
                         With SmtpMail
 
                             If m_SMTP_Validar Then .Credentials = New Net.NetworkCredential(m_SMTP_User, SMTP_Senha)
@@ -358,7 +358,7 @@ Public Class clsMail
 
                     Catch ex As Exception
                         m_Mensagem = "SEND EMAIL:" + ex.Message
-                        B = False
+                        bOk = False
                     End Try
                 End If
                 ' The message, with its attached files, and the connection are released.
@@ -367,22 +367,22 @@ Public Class clsMail
 
             Catch ex As Net.Mail.SmtpFailedRecipientsException
                 m_Mensagem = "ERRO nos Receptores:" + ex.Message
-                B = False
+                bOk = False
             Catch ex As Net.Mail.SmtpFailedRecipientException
                 m_Mensagem = "ERRO no Receptor:" + ex.Message
-                B = False
+                bOk = False
             Catch ex As Net.Mail.SmtpException
                 m_Mensagem = "ERRO SMTP:" + ex.Message
-                B = False
+                bOk = False
             Catch ex As Exception
                 m_Mensagem = "ERRO GERAL EMAIL:" + ex.Message
-                B = False
+                bOk = False
             End Try
         End If
 
         ' When False, Mensagem holds the reason. It is not cleared on success, so it may still
         ' hold an earlier error.
-        Return B
+        Return bOk
     End Function
 
 End Class

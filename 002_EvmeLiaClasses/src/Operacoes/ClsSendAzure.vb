@@ -174,8 +174,7 @@ Namespace Operacoes
 
             'Configure service client and get a file share reference
 
-            Dim fileName As String
-            Dim filePath As String = 0
+            Dim filePath As String
 
             Dim nIndex As Long = 0
             Dim sFiles() As String = {}
@@ -239,12 +238,11 @@ Namespace Operacoes
                     sNameFile = sFiles(sFiles.Length - 1)
 
                     srcFile = azureDir.GetFileReference(sNameFile)
-                    Dim fileName_ As String = filePath
                     ' The file can vanish between listing and upload. That is recorded as -3, and
                     ' the loop goes on with the next file.
-                    If System.IO.File.Exists(fileName_) Then
+                    If System.IO.File.Exists(filePath) Then
                         RaiseEvent OnSendFileBegin(filePath)
-                        Await srcFile.UploadFromFileAsync(fileName_, m_cts.Token)
+                        Await srcFile.UploadFromFileAsync(filePath, m_cts.Token)
                         RaiseEvent OnSendFileEnd(filePath)
                     Else
                         RaiseEvent OnSendFileError(filePath)

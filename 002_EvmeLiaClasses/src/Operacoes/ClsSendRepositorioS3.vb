@@ -372,7 +372,7 @@ Namespace Operacoes
 
                 Dim s3Client As New AmazonS3Client(credentials, s3Config)
 
-                Dim transferUtility As New Amazon.S3.Transfer.TransferUtility(CType(s3Client, IAmazonS3))
+                Dim transferUtility As New Amazon.S3.Transfer.TransferUtility(s3Client)
                 Dim uploadRequest As New Amazon.S3.Transfer.TransferUtilityUploadRequest
 
                 For i = 0 To filesWithKeys.Count - 1
@@ -477,7 +477,6 @@ Namespace Operacoes
                 Dim credentials = New BasicAWSCredentials(oSettings.S3AccessKey, oSettings.S3Secretkey)
                 Dim s3Config = BuildS3Config()
 
-                Dim oClient As New AmazonS3Client(credentials, s3Config)
                 Dim s3Client = New AmazonS3Client(credentials, s3Config)
                 Dim listRequest As New ListObjectsV2Request With {
                 .BucketName = oSettings.S3Bucket
@@ -489,7 +488,7 @@ Namespace Operacoes
                 End If
                 Dim listResponse As ListObjectsV2Response = Await ListarTodasAsPaginasAsync(s3Client, listRequest)
 
-                Dim oResl As Boolean
+                Dim bIsFolder As Boolean
                 ' Failures while reporting the count are ignored, so the cleanup still runs.
                 Try
                     RaiseEvent OnDeleteFilesNumber(listResponse.S3Objects.Count)
@@ -500,10 +499,10 @@ Namespace Operacoes
                 For Each obj In listResponse.S3Objects
                     ' Keys ending in "/" are folder placeholders and are never deleted, whatever
                     ' their age.
-                    oResl = obj.Key.Substring(obj.Key.Length - 1, 1) = "/"
+                    bIsFolder = obj.Key.Substring(obj.Key.Length - 1, 1) = "/"
                     RaiseEvent OnDeleteVerify(obj.Key)
                     If Not m_bInfoReduzida Then m_Mensagem &= vbCrLf & "   " & obj.Key
-                    If obj.LastModified < expireDate And Not oResl Then
+                    If obj.LastModified < expireDate And Not bIsFolder Then
                         Dim deleteRequest = New DeleteObjectRequest With {
                          .BucketName = oSettings.S3Bucket,
                          .Key = obj.Key
@@ -516,7 +515,7 @@ Namespace Operacoes
                         nCont += 1
                     End If
                 Next
-                oClient.Dispose() : s3Client.Dispose()
+                s3Client.Dispose()
 
                 RaiseEvent OnInformation("Nº de ficheiros removidos :" & nCont.ToString)
                 m_Mensagem &= vbCrLf & "   Nº de ficheiros removidos :" & nCont.ToString & vbCrLf & "Fim da limpeza do repositório"

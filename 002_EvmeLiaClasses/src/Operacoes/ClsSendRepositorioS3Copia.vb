@@ -346,7 +346,6 @@ Public Class ClsSendRepositorioS3Copia
         Try
             Dim creds As New BasicAWSCredentials(oSettings.S3AccessKey, oSettings.S3Secretkey)
             Dim cfg = BuildS3Config()
-            Dim s3ClientTest As New AmazonS3Client(creds, cfg)
             Dim s3Client As New AmazonS3Client(creds, cfg)
 
             'Obter lista de ficheiros
@@ -385,7 +384,7 @@ Public Class ClsSendRepositorioS3Copia
                     End With
                 End If
             Next
-            s3ClientTest.Dispose() : s3Client.Dispose()
+            s3Client.Dispose()
             RaiseEvent OnInformation("Nº de ficheiros removidos :" & nCont.ToString)
             m_Mensagem = m_Mensagem & vbNewLine & "   Nº de ficheiros removidos :" & nCont.ToString & vbNewLine & "Fim da limpeza do repositório"
             ' The full summary stays in Mensagem, while the event carries only a short text.

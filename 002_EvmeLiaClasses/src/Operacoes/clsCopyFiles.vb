@@ -108,17 +108,17 @@ Public Class clsCopyFiles
         Dim sPastaParaCopiar As String = oSettings.PastaCopy & "\"
         Dim CopiarFicheiro As Boolean
         Dim i As Integer
-        Dim Array() As String = {}
+        Dim sPartes() As String = {}
         Dim lCountCpy As Long = 0
 
         CopiarFicheiros = True
 
         For i = 0 To m_Counter - 1
             sFicheiro = Classes.Rotinas.UtilityFunctions.SubstituirVarBakups(m_ListaFiles(i))
-            Array = sFicheiro.Split("\"c, "/"c)
+            sPartes = sFicheiro.Split("\"c, "/"c)
             ' Only the file name is kept, so sources with the same name from different folders go
             ' to one destination and the later one overwrites the earlier.
-            sFicheiroDestino = sPastaParaCopiar & Array(Array.Length - 1)
+            sFicheiroDestino = sPastaParaCopiar & sPartes(sPartes.Length - 1)
 
             If oSettings.CpyDiferencial Then
                 ' Copies when the destination is missing or the source is strictly newer. Equal
@@ -153,14 +153,14 @@ Public Class clsCopyFiles
     End Function
 
     Public Function DoLimpezaPastas() As Boolean
-        Dim focontrol As Boolean
+        Dim bSemErros As Boolean
         Dim colFiles() As String
         Dim sFicheiro As String
         Dim i As Integer
         Dim pasta As String = ""
         Dim lCount As Long = 0
 
-        focontrol = True
+        bSemErros = True
         m_Mensagem = "Limpeza de  Pastas: "
         For i = 1 To oSettings.NumDirLimpar
             pasta = oSettings.DirLimpar(i)
@@ -182,7 +182,7 @@ Public Class clsCopyFiles
                         If m_bInfoReduzida = False Then
                             m_Mensagem = m_Mensagem & vbCrLf & "  " & sFicheiro & " (ERRO:" & ex.Message & ")"
                         End If
-                        focontrol = False
+                        bSemErros = False
                     End Try
                 End If
             Next
@@ -190,7 +190,7 @@ Public Class clsCopyFiles
             ' lCount is never reset, so each folder shows the running total.
             m_Mensagem = m_Mensagem & vbCrLf & "Eliminados " & lCount.ToString & " Ficheiro(s)"
         Next
-        DoLimpezaPastas = focontrol
+        DoLimpezaPastas = bSemErros
 
     End Function
 
