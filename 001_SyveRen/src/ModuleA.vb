@@ -10,7 +10,7 @@ Module ModuleA
         Dim bucketName As String = "NOME_DO_BUCKET"
         ' Objects last modified before now minus 30 days are deleted. Run on the 31st, anything
         ' last changed before the 1st at the same hour goes.
-        Dim ActualData As DateTime = DateTime.Now.AddDays(-30) ' Define o limite para exclusão (30 dias atrás)
+        Dim dataLimite As DateTime = DateTime.Now.AddDays(-30) ' Define o limite para exclusão (30 dias atrás)
 
         Dim s3Client As New AmazonS3Client(accessKey, secretKey, RegionEndpoint.USEast1)
 
@@ -30,7 +30,7 @@ Module ModuleA
 
             ' Para cada objeto no bucket, verificar a data e excluir se necessário
             For Each oObj As S3Object In listResponse.S3Objects
-                If oObj.LastModified < ActualData Then
+                If oObj.LastModified < dataLimite Then
                     Dim deleteRequest As New DeleteObjectRequest()
                     deleteRequest.BucketName = bucketName
                     deleteRequest.Key = oObj.Key

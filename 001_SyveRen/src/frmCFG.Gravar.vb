@@ -183,7 +183,7 @@ Partial Public Class frmCFG
                     For x = 0 To ListFTP.Items.Count - 1
                         .AddFileFTP(ListFTP.Items(x))
                     Next
-                    .CloudTipo = EvmeLia.Classes.Geral.ClsConfigCopy.enumCloud.s3
+                    .CloudTipo = EvmeLia.Classes.Geral.ClsConfigCopy.enumCloud.S3
                 Else
                     'FTP
                     .S3Pasta = ""
