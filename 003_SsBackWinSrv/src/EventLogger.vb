@@ -11,7 +11,7 @@ Public Class EventLogger
         Dim objEventLog As New EventLog
         Try
             'Register the App as an Event Source
-            If Not EventLog.SourceExists(myAppName) = True Then
+            If Not EventLog.SourceExists(myAppName) Then
                 ' Creating an event source needs administrative rights. The installer runs the
                 ' service as LocalSystem.
                 EventLog.CreateEventSource(myAppName, myAppProd)

@@ -19,7 +19,7 @@ Public Class SsBakWinSrv
     Private Tmr As Timers.Timer
     Private TrfSeq As Timers.Timer
 
-    Private MyConter As Integer
+    Private MyCounter As Integer
     Private MyPastaWork As String = System.AppDomain.CurrentDomain.BaseDirectory
 
     Private ObjLicenca As EvmeLia.Classes.Geral.clsReadLicenca
@@ -98,7 +98,7 @@ Public Class SsBakWinSrv
         TrfSeq.Enabled = False
 
         bGoNextStep = False
-        MyConter = 0
+        MyCounter = 0
         EventLogger.WriteToEventLog("v2025.1.4 - Arranque do serviço", EventLogEntryType.Information)
         Try
 
@@ -107,7 +107,7 @@ Public Class SsBakWinSrv
             '-------------------------------------------------------
             ObjLicenca = New EvmeLia.Classes.Geral.clsReadLicenca(MyFunc.CvPasta(MyPastaWork))
             If Not ObjLicenca.OpenLicencabackup(MyPastaWork, iHaspId.ToString) Then
-                EventLogger.WriteToEventLog("ERRO GRAVE" & vbCrLf.ToString & "Machine ID = " & iHaspId.ToString & " - " & ObjLicenca.Mensagem, EventLogEntryType.Error)
+                EventLogger.WriteToEventLog("ERRO GRAVE" & vbCrLf & "Machine ID = " & iHaspId.ToString & " - " & ObjLicenca.Mensagem, EventLogEntryType.Error)
 
             ElseIf ObjLicenca.Valida And ObjLicenca.Autorizada Or ObjLicenca.FreewareVersion Then
 
@@ -115,18 +115,18 @@ Public Class SsBakWinSrv
                 If Not ObjLicenca.PodeSerUsada Then
                     '   Verifica licenca
                     If ObjLicenca.FreewareVersion Then
-                        Mensagem = "Tem de renovar a Licença..." & vbCrLf.ToString & " Licença de avaliação terminou em " & CStr(ObjLicenca.DataSubscricao)
+                        Mensagem = "Tem de renovar a Licença..." & vbCrLf & " Licença de avaliação terminou em " & CStr(ObjLicenca.DataSubscricao)
                         EventLogger.WriteToEventLog(Mensagem, EventLogEntryType.Warning)
                     Else
-                        Mensagem = "Tem de renovar a Licença..." & vbCrLf.ToString & " Validade terminou em " & CStr(ObjLicenca.DataSubscricao)
+                        Mensagem = "Tem de renovar a Licença..." & vbCrLf & " Validade terminou em " & CStr(ObjLicenca.DataSubscricao)
                         EventLogger.WriteToEventLog(Mensagem, EventLogEntryType.Warning)
                     End If
                 Else
                     If ObjLicenca.FreewareVersion Then
-                        Mensagem = "Serviço arrancou..." & vbCrLf.ToString & " Licença de avaliação até " & CStr(ObjLicenca.DataSubscricao)
+                        Mensagem = "Serviço arrancou..." & vbCrLf & " Licença de avaliação até " & CStr(ObjLicenca.DataSubscricao)
                         EventLogger.WriteToEventLog(Mensagem, EventLogEntryType.Information)
                     Else
-                        Mensagem = "Serviço arrancou..." & vbCrLf.ToString & " Licença válida até " & CStr(ObjLicenca.DataSubscricao)
+                        Mensagem = "Serviço arrancou..." & vbCrLf & " Licença válida até " & CStr(ObjLicenca.DataSubscricao)
                         EventLogger.WriteToEventLog(Mensagem, EventLogEntryType.Information)
 
                     End If
@@ -138,7 +138,7 @@ Public Class SsBakWinSrv
                 Else
                     Mensagem = " Não está licenciado(" & MyPastaWork & ") [" & ObjLicenca.HaspMachineID & "] (" & CStr(ObjLicenca.Erro) & ") - Contacte os nossos serviços"
                 End If
-                Mensagem = "Verifique o licenciamento" & vbCrLf.ToString & Mensagem
+                Mensagem = "Verifique o licenciamento" & vbCrLf & Mensagem
                 EventLogger.WriteToEventLog(Mensagem, EventLogEntryType.Information)
             End If
             '----------------------------------------------
@@ -152,7 +152,7 @@ Public Class SsBakWinSrv
                     m_NumMaxCfg = m_GrpCfg.RowCount
                     ' The freeware version runs only the first configuration.
                     If ObjLicenca.FreewareVersion Then m_NumMaxCfg = 1
-                    Mensagem = "Configuração(ões) válida(s) " & vbCrLf.ToString & m_GrpCfg.Mensagem
+                    Mensagem = "Configuração(ões) válida(s) " & vbCrLf & m_GrpCfg.Mensagem
                     EventLogger.WriteToEventLog(Mensagem, EventLogEntryType.Information)
 
                     ' GerarNextDate sets each job's next run before the first scan. Mensagem
@@ -161,14 +161,14 @@ Public Class SsBakWinSrv
                         ObjCfg = m_GrpCfg.CfgLinha(i)
                         ObjCfg.GerarNextDate()
                         '       -------------------------------
-                        Mensagem &= vbCrLf.ToString & i.ToString & " - " & ObjCfg.Titulo & " ( " & ObjCfg.ShedulerTime & " / " & ObjCfg.ShedulerHora & ") "
+                        Mensagem &= vbCrLf & i.ToString & " - " & ObjCfg.Titulo & " ( " & ObjCfg.ShedulerTime & " / " & ObjCfg.ShedulerHora & ") "
                         ObjCfg = Nothing
                     Next
                     m_CurrentCfg = 1
                     EventLogger.WriteToEventLog(Mensagem, EventLogEntryType.Information)
 
                 Else
-                    Mensagem = "Falha na configuração " & vbCrLf.ToString & m_GrpCfg.Mensagem
+                    Mensagem = "Falha na configuração " & vbCrLf & m_GrpCfg.Mensagem
                     EventLogger.WriteToEventLog(Mensagem, EventLogEntryType.Warning)
                     bGoNextStep = False
                 End If
@@ -178,7 +178,7 @@ Public Class SsBakWinSrv
             Tmr.Enabled = True
 
         Catch ex As Exception
-            Mensagem = "Falha grave no arranque" & vbCrLf.ToString & ex.Message
+            Mensagem = "Falha grave no arranque" & vbCrLf & ex.Message
             EventLogger.WriteToEventLog(Mensagem, EventLogEntryType.Error)
             ' As after a failed check: the first tick stops the service.
             bGoNextStep = False
@@ -218,10 +218,6 @@ Public Class SsBakWinSrv
         End If
     End Sub
     Private Sub MyTickTarefa(ByVal Obj As Object, ByVal e As EventArgs)
-        Dim MinCurr As Integer
-        Dim CurDateMin As Date
-        MinCurr = MyTimeMinutos()
-        CurDateMin = MyDateNow()
         '   brake timer
         TrfSeq.Enabled = False
         '   verifica se terminou lista?
@@ -337,7 +333,7 @@ Public Class SsBakWinSrv
             iType = EventLogEntryType.Warning
         End If
 
-        EventLogger.WriteToEventLog(sName & vbCrLf.ToString & vbCrLf.ToString & sMensagem, iType)
+        EventLogger.WriteToEventLog(sName & vbCrLf & vbCrLf & sMensagem, iType)
 
     End Sub
     Private Sub RegistarHistorico(ByVal smensagem As String)
@@ -362,7 +358,7 @@ Public Class SsBakWinSrv
 
         Catch ex As Exception
             ' A history write failure is reported in the event log and does not stop the scan.
-            EventLogger.WriteToEventLog("HISTÓRICO" & vbCrLf.ToString & vbCrLf.ToString & ex.Message, EventLogEntryType.Error)
+            EventLogger.WriteToEventLog("HISTÓRICO" & vbCrLf & vbCrLf & ex.Message, EventLogEntryType.Error)
         End Try
 
         ' Close is outside the Try so the writer is also closed after a failed write. sw is still
