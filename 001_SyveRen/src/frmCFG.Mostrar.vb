@@ -1,9 +1,6 @@
 Imports EvmeLia.Classes.Rotinas
 Imports EvmeLia.Classes.Geral
-Imports EvmeLia.Classes.DataBase
-Imports EvmeLia.Classes.FTP
 Imports Ionic.Zip
-Imports EvmeLia.Classes.EMAIL
 Imports SyveRen.Cyraren.Rotinas
 
 Partial Public Class frmCFG

@@ -259,7 +259,7 @@ Public Class frmMain
                 End If
             Catch ex As Exception
                 Call Dialogos.MostraMensagem(Me, "Alterar estado do Serviço", "Erro ao tentar parar o serviço:" & vbNewLine & _
-                    ex.Message.ToString, False)
+                    ex.Message, False)
             End Try
         Else
             Try
@@ -271,7 +271,7 @@ Public Class frmMain
                 End If
             Catch ex As Exception
                 Call Dialogos.MostraMensagem(Me, "Alterar estado do Serviço", "Erro ao tentar iniciar o serviço:" & vbNewLine & _
-                    ex.Message.ToString, False)
+                    ex.Message, False)
             End Try
         End If
         Me.TimerSrv.Enabled = True

@@ -1,4 +1,3 @@
-Imports EvmeLia.Classes.FileSystem
 Imports EvmeLia.Classes
 
 Public Class frmSendE
