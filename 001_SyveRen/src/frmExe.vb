@@ -1006,13 +1006,13 @@ Public Class frmExe
 
         ' Files are processed in list order, and each one moves BarLista by one through
         ' DisplayBarraLista.
-        For iZip As Integer = 0 To iTamanho - 1
+        For iFicheiro As Integer = 0 To iTamanho - 1
             If worker.CancellationPending Then
                 e.Cancel = True
                 Exit For
             Else
-                fSource = Rotinas.UtilityFunctions.SubstituirVarBakups(sListaFiles(iZip))
-                Me.Invoke(New DisplayInfoDelegate(AddressOf DisplayBarraLista), " Ficheiro " & iZip + 1 & " de " & iTamanho)
+                fSource = Rotinas.UtilityFunctions.SubstituirVarBakups(sListaFiles(iFicheiro))
+                Me.Invoke(New DisplayInfoDelegate(AddressOf DisplayBarraLista), " Ficheiro " & iFicheiro + 1 & " de " & iTamanho)
                 Dim sStr() As String = fSource.Split("\"c, "/"c)
                 Me.Invoke(New ProcessarBarra(AddressOf IniciarBarra))
 
@@ -1216,14 +1216,14 @@ Public Class frmExe
         Dim oSendMail As Mail.clsMail = New Mail.clsMail
         Dim sBody As String = ""
         Dim i As Integer
-        Dim MyBool As Boolean = False
+        Dim bEnviar As Boolean = False
 
         With oSettings.CfgLinha(m_IndiceCfg)
 
             ' if calcula o email a enviar
-            MyBool = Not (.EmailOnlyIfError) And Not (.EmailOnlyIfOK) Or bErro And .EmailOnlyIfError Or Not bErro And .EmailOnlyIfOK
+            bEnviar = Not (.EmailOnlyIfError) And Not (.EmailOnlyIfOK) Or bErro And .EmailOnlyIfError Or Not bErro And .EmailOnlyIfOK
         End With 'oSettings.CfgLinha(m_IndiceCfg)
-        If MyBool Then
+        If bEnviar Then
 
             'A enviar por email
             '------------------
@@ -1600,7 +1600,7 @@ Public Class frmExe
             DisplayResultsDetalhes(" " & sfile)
 
             Dim ss() As String = sfile.Split("\"c, "/"c)
-            Dim sdestFile = ss(ss.Length - 1).ToString()
+            Dim sdestFile = ss(ss.Length - 1)
 
             ' The target is CloudDestino plus a slash plus the file name. CloudDestino must
             ' therefore form an absolute URI that New Uri accepts, and must not end in a slash.
